@@ -1,0 +1,6 @@
+''' <summary>
+''' Layout only; ProgressDialog drives its controls from its own thread.
+''' </summary>
+Public Class frmProgress
+
+End Class
