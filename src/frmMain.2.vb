@@ -14,7 +14,7 @@ Partial Public Class frmMain
     ' ラベル移動の終了
     Private Sub RedrawMoveLabel()
         Dim ptP As System.Drawing.Point, ltLng As LatLng
-        Dim rctLbl As rctPoint
+        Dim rctLbl As typRect
 
         ' GetPointToLatLng takes Y as counted up from the bottom edge, so the label's top-down Y
         ' is flipped first. With a height of 600 and rct.Y = 100 this gives 500, which is 200 px
@@ -55,7 +55,7 @@ Partial Public Class frmMain
         ' as the row index into mdtProperty.
         If mrctMov.table = "マンションデータ" Then
             'マンションデータの場合はデータセットの更新
-            With mdtProperty.Rows(mrctMov.num)
+            With mdtProperty.Select("[ID] = '" & sID & "'")(0)
                 .Item("LabelLatitude") = ltLng.Lat
                 .Item("LabelLongitude") = ltLng.Lng
             End With
@@ -86,7 +86,7 @@ Partial Public Class frmMain
 
     ' マウスホイールイベント
     Private Sub frmMain_MouseWheel(ByVal sender As Object, _
-                            ByVal e As System.Windows.Forms.MouseEventArgs)
+                            ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         If Not mblnMapHover Then Exit Sub
 
         ' Each wheel event zooms by exactly one level, whatever the size of Delta. A Delta of zero
@@ -245,7 +245,7 @@ Partial Public Class frmMain
 
     ' 物件検索
     Private Sub toolSearchProperty_Click(ByVal sender As Object, _
-                              ByVal e As System.EventArgs)
+                              ByVal e As System.EventArgs) Handles toolSearchProperty.Click
 
         ' ResetMode sets gFormSearchProperty to Nothing, so a new search form is always created
         ' here.
@@ -335,7 +335,7 @@ Partial Public Class frmMain
     ' ツールバー管理地図データ詳細表示
 
     Private Sub toolInfo_Click(ByVal sender As System.Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles toolInfo.Click
         mDrawFigure = enmDrawMode.Normal
         ResetToolStripChecked()
         toolInfo.Checked = True
@@ -343,7 +343,7 @@ Partial Public Class frmMain
 
     ' リセットモード
     Private Sub toolReset_Click(ByVal sender As Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles toolReset.Click
         ResetMode()
     End Sub
 
@@ -399,7 +399,7 @@ Partial Public Class frmMain
 
     'エクセルに出力
     Private Sub toolExcel_Click(ByVal sender As System.Object, _
-                                ByVal e As System.EventArgs)
+                                ByVal e As System.EventArgs) Handles toolExcel.Click
         PropertyInfoExcel()
     End Sub
 
@@ -521,7 +521,7 @@ Partial Public Class frmMain
     ' 情報ユーザーデータ
 
     Private Sub toolUserTable_SelectedIndexChanged(ByVal sender As System.Object, _
-                                            ByVal e As System.EventArgs)
+                                            ByVal e As System.EventArgs) Handles toolUserTable.SelectedIndexChanged
 
         ' The old selection ID is cleared first, because the sort handler re-selects rows by this
         ' ID.
@@ -681,7 +681,7 @@ Partial Public Class frmMain
 
     ' 物件一覧ダブルクリックイベント
     Private Sub dgvProperty_DoubleClick(ByVal sender As Object, _
-                                    ByVal e As System.EventArgs)
+                                    ByVal e As System.EventArgs) Handles dgvProperty.DoubleClick
         Dim tSel As New typSelInfo
 
         With dgvProperty
@@ -693,7 +693,7 @@ Partial Public Class frmMain
 
     ' ユーザーテーブル一覧ダブルクリックイベント
     Private Sub dgvUserTable_DoubleClick(ByVal sender As Object, _
-                                         ByVal e As System.EventArgs)
+                                         ByVal e As System.EventArgs) Handles dgvUserTable.DoubleClick
         Dim sField As String
         Dim tSel As New typSelInfo
 
@@ -710,7 +710,7 @@ Partial Public Class frmMain
 
     ' 期一覧ダブルクリックイベント
     Private Sub dgvTerm_DoubleClick(ByVal sender As Object, _
-                                    ByVal e As System.EventArgs)
+                                    ByVal e As System.EventArgs) Handles dgvTerm.DoubleClick
         With dgvTerm
             If IsNothing(.CurrentRow) Then Exit Sub
             OpenInfoTerm(.CurrentRow.Cells("ID").Value)
@@ -726,7 +726,7 @@ Partial Public Class frmMain
 
     ' ユーザーテーブル・ソート
     Private Sub dgvUserTable_Sorted(ByVal sender As Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles dgvUserTable.Sorted
         Dim sfldID As String = ""
         GetUserTableSelectField(toolUserTable.Text, sfldID)
         SyncSortedDataGrid(dgvUserTable, mstrSelectUserID, sfldID)
@@ -734,24 +734,24 @@ Partial Public Class frmMain
 
     ' 物件一覧・ソート
     Private Sub dgvProperty_Sorted(ByVal sender As Object, _
-                            ByVal e As System.EventArgs)
+                            ByVal e As System.EventArgs) Handles dgvProperty.Sorted
         SyncSortedDataGrid(dgvProperty, mstrSelectPropertyID, "ID")
     End Sub
 
     ' 物件の抽出結果が変わった時、期の一覧をクリア
     Private Sub dgvProperty_DataSourceChanged(ByVal sender As Object, _
-                                              ByVal e As System.EventArgs)
+                                              ByVal e As System.EventArgs) Handles dgvProperty.DataSourceChanged
         dgvTerm.DataSource = Nothing
     End Sub
 
     ' 物件一覧・クリック、ユーザーテーブル・クリック
     Private Sub dgvProperty_Click(ByVal sender As Object, _
-                              ByVal e As System.EventArgs)
+                              ByVal e As System.EventArgs) Handles dgvProperty.Click
         DataGridViewClick(dgvProperty)
     End Sub
 
     Private Sub dgvUserTable_Click(ByVal sender As Object, _
-                                   ByVal e As System.EventArgs)
+                                   ByVal e As System.EventArgs) Handles dgvUserTable.Click
         DataGridViewClick(dgvUserTable)
     End Sub
 
@@ -862,7 +862,7 @@ Partial Public Class frmMain
 
     ' 期一覧クリックイベント
     Private Sub dgvTerm_Click(ByVal sender As Object, _
-                              ByVal e As System.EventArgs)
+                              ByVal e As System.EventArgs) Handles dgvTerm.Click
         If IsNothing(dgvTerm.CurrentRow) Then Exit Sub
         mstrSelectTermID = dgvTerm.CurrentRow.Cells("ID").Value
     End Sub

@@ -24,7 +24,7 @@ Partial Public Class frmMain
 
 
     '期一覧グリッド　データソート後、選択する
-    Private Sub dgvTerm_Sorted(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub dgvTerm_Sorted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvTerm.Sorted
         Dim prevRowInx As Integer
         With dgvTerm
             Dim dt As DataTable = CType(.DataSource, DataTable)
@@ -80,16 +80,16 @@ Partial Public Class frmMain
         SetDataGridViewHeaderText(dgvTerm)
     End Sub
 
-    Private Sub dgvProperty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgvProperty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvProperty.KeyDown
         ' Marks every key as handled so the grid does not act on it.
         e.Handled = True
     End Sub
 
-    Private Sub dgvTerm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgvTerm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvTerm.KeyDown
         e.Handled = True
     End Sub
 
-    Private Sub dgvUserTable_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dgvUserTable_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvUserTable.KeyDown
         e.Handled = True
     End Sub
 
@@ -264,7 +264,7 @@ Partial Public Class frmMain
         Return dblDistance
     End Function
 
-    Private Sub cmdListView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdListView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdListView.Click
         Dim blnVisible As Boolean = Not SplitContainer2.Visible
         ViewList(blnVisible)
     End Sub
@@ -289,7 +289,7 @@ Partial Public Class frmMain
         ResizeMap()
     End Sub
 
-    Private Sub cmdUserView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdUserView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUserView.Click
         ViewUserTableGrid()
     End Sub
 
@@ -592,7 +592,7 @@ Partial Public Class frmMain
             & " [tblTermInfo].[FloorSell]," _
             & " [tblTermInfo].[FloorAll]" _
             & " FROM [tblTermInfo]" _
-            & " RIGHT JOIN [マンションデータ] ON [tblTermInfo].[BukkenID ] = [マンションデータ].[BukkenID]" _
+            & " RIGHT JOIN [マンションデータ] ON [tblTermInfo].[BukkenID] = [マンションデータ].[BukkenID]" _
             & " WHERE [マンションデータ].[BukkenID] IN (" & sID & " )" _
             & " ORDER BY [マンションデータ].[BukkenID], [tblTermInfo].[TermNo]"
 
@@ -661,7 +661,7 @@ Partial Public Class frmMain
 
 
     'ユーザデータのインポート処理
-    Private Sub toolImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub toolImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolImport.Click
         Dim sFile As String = GetImportFileName()
         ' An empty name means the file dialog was cancelled.
         If sFile = "" Then

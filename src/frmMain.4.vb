@@ -436,7 +436,7 @@ Import_Error:
         Next
 
     End Sub
-    Private Sub toolFilterUserData_Click(sender As Object, e As EventArgs)
+    Private Sub toolFilterUserData_Click(sender As Object, e As EventArgs) Handles toolFilterUserData.Click
         Dim objForm As New frmFilterUserData
         If toolUserTable.Text = "" Then
             MessageBox.Show("ユーザーデータを選択してください")

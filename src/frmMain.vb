@@ -24,6 +24,20 @@ Partial Public Class frmMain
     Dim mExistFigure As enmDrawMode                     '描画済み図形
     Dim mrctMeasure() As typRect                        '計測点（PictureBox座標）
 
+    Dim mnZoom As Integer                               '地図の拡大レベル
+    Dim mclsMapStyle As List(Of MapStyle)               '地図スタイル一覧
+    Dim mMapLast As Bitmap                              '最後に描画を終えたマップ
+    Dim mnLastPnt As Integer                            '選択色表示中のプロット
+    Dim mblnMapHover As Boolean                         'マップ上にマウスがある
+    Dim mblnSearch As Boolean                           '物件検索結果を表示中
+    Dim mblnShpDrag As Boolean                          '図形のドラッグ中
+    Dim mblnLblDrag As Boolean                          'ラベルのドラッグ中
+    Dim mblnMapDrag As Boolean                          'マップのドラッグ中
+    Dim mblnMeasureDrag As Boolean                      '計測点のドラッグ中
+    Dim mblnPolygon As Boolean                          'ポリゴンの頂点入力中
+    Dim mpntOffset As Point                             'ドラッグ開始位置とラベル左上の差
+    Dim mstrSelectPropertyID As String                  '選択中の物件ID
+
     Friend WithEvents picScale As System.Windows.Forms.PictureBox
 
 #Region " プロット "
@@ -633,6 +647,7 @@ Partial Public Class frmMain
         pen = New Pen(Color.Black, 4)
 
         DrawMap(False)
+        WaitAsyncCancel()                                                      '地図の読込終了を待つ
 
         g = Graphics.FromImage(picMap.Image)
 
@@ -862,7 +877,7 @@ Partial Public Class frmMain
         End If
 
         Select Case mExistFigure
-            Case enmDrawMode.Circle, enmDrawMode.Rectangle
+            Case enmDrawMode.Circle, enmDrawMode.Rect
                 DrawRubberBandShape(Scale)
 
             Case enmDrawMode.Polygon
@@ -939,6 +954,550 @@ Partial Public Class frmMain
         End With
 
     End Sub
+
+#End Region
+
+#Region " 起動・終了 "
+
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        'システムデータベースに接続
+        If Not OpenConnection(cn, gstrSystemPath, gstrSystemPass) Then
+            Me.Close()
+            Exit Sub
+        End If
+
+        mpathShape = New Drawing2D.GraphicsPath
+        ReDim mRctPnt(0)
+        ReDim mRctLbl(0)
+
+        '地図スタイルの読込
+        ReadMapStyle()
+
+        '初期表示位置
+        mCenterLL = New LatLng(35.635, 139.67)
+        mnZoom = 14
+
+        gFormAddress = New frmAddress
+
+        SetUserTableCombo()
+
+        '地図スタイルの選択（スタイル設定、地図・物件一覧・尺度の描画）
+        toolMapType.SelectedIndex = 0
+        SetScaleDefaultPosition()
+
+    End Sub
+
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If bgWorker.IsBusy Then bgWorker.CancelAsync()
+        cn.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 地図スタイル設定ファイルの読込
+    ''' </summary>
+    Private Sub ReadMapStyle()
+        Dim jss As New JavaScriptSerializer
+        Dim sJson As String
+
+        sJson = IO.File.ReadAllText(IO.Path.Combine(My.Application.Info.DirectoryPath, "MapStyle.json"), System.Text.Encoding.UTF8)
+        mclsMapStyle = jss.Deserialize(Of List(Of MapStyle))(sJson)
+
+        toolMapType.Items.Clear()
+        For Each sty As MapStyle In mclsMapStyle
+            toolMapType.Items.Add(sty.Description)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ユーザーテーブルのコンボ設定
+    ''' </summary>
+    Private Sub SetUserTableCombo()
+        Dim dt As DataTable
+
+        RemoveHandler toolUserTable.SelectedIndexChanged, AddressOf toolUserTable_SelectedIndexChanged
+        toolUserTable.Items.Clear()
+        dt = OledbGetDataTable(cn, "SELECT [TableName] FROM [sysUserTable] WHERE [ID] <> 0 ORDER BY [ID]")
+        For Each row As DataRow In dt.Rows
+            toolUserTable.Items.Add(row("TableName"))
+        Next
+        AddHandler toolUserTable.SelectedIndexChanged, AddressOf toolUserTable_SelectedIndexChanged
+    End Sub
+
+    '物件一覧ラベルの色
+    Private Sub SetModePropertyLabelColor(ByVal clr As Color)
+        lblPropertyList.BackColor = clr
+    End Sub
+
+    'ユーザーデータラベルの色
+    Private Sub SetModeUserDataLabelColor(ByVal clr As Color)
+        lblUserData.BackColor = clr
+    End Sub
+
+    ''' <summary>
+    ''' 分割位置の変更後、マップをパネルに合わせて再描画
+    ''' </summary>
+    Private Sub ResizeMap()
+        picMap.Size = pnlMap.ClientSize
+        DrawMap(False)
+        SetScaleDefaultPosition()
+        ViewScale(0)
+    End Sub
+
+#End Region
+
+#Region " 地図描画 "
+
+    ''' <summary>
+    ''' 地図の描画
+    ''' </summary>
+    ''' <param name="blnLast">Trueの場合は最後に描画したマップを復元</param>
+    Private Sub DrawMap(ByVal blnLast As Boolean)
+
+        Dim state As New typState
+        Dim lllT As LatLng
+        Dim nX1, nX2, nY1, nY2, nX, nY As Integer
+        Dim rctView As Rectangle
+        Dim typRct As typMapRect
+        Dim g As Graphics
+
+        If blnLast Then
+            If Not IsNothing(mMapLast) Then picMap.Image = New Bitmap(mMapLast)
+            picMap.Refresh()
+            Exit Sub
+        End If
+
+        '通常モードは全物件表示
+        If Not mblnSearch And mExistFigure = enmDrawMode.Normal Then
+            SetPropertyDataSource(GetSQLStringProperty(""))
+        End If
+
+        '読込中の地図を中断
+        If bgWorker.IsBusy Then
+            bgWorker.CancelAsync()
+            WaitAsyncCancel()
+        End If
+
+        mCenterP = New Point(picMap.Width / 2, picMap.Height / 2)
+        picMap.Image = New Bitmap(Math.Max(picMap.Width, 1), Math.Max(picMap.Height, 1))
+        g = Graphics.FromImage(picMap.Image)
+        g.Clear(Color.White)
+        g.Dispose()
+
+        '表示範囲の緯度経度（GetPointToLatLngのYは下端から上向き）
+        lllT = GetPointToLatLng(picMap, New Point(0, 0))
+        state.rect.Lat1 = lllT.Lat : state.rect.Lng1 = lllT.Lng
+        lllT = GetPointToLatLng(picMap, New Point(picMap.Width, picMap.Height))
+        state.rect.Lat2 = lllT.Lat : state.rect.Lng2 = lllT.Lng
+
+        '表示範囲のタイル番号（丸め誤差分を前後に１つ広げる）
+        nX1 = prjGetLngToX(state.rect.Lng1, mnZoom) - 1
+        nX2 = prjGetLngToX(state.rect.Lng2, mnZoom) + 1
+        nY1 = Math.Min(prjGetLatToY(state.rect.Lat1, mnZoom), prjGetLatToY(state.rect.Lat2, mnZoom)) - 1
+        nY2 = Math.Max(prjGetLatToY(state.rect.Lat1, mnZoom), prjGetLatToY(state.rect.Lat2, mnZoom)) + 1
+
+        rctView = New Rectangle(0, 0, picMap.Width, picMap.Height)
+        ReDim state.mapRect(-1)
+        For nX = nX1 To nX2
+            For nY = nY1 To nY2
+                'タイル左上の位置
+                typRct.nX = nX : typRct.nY = nY
+                typRct.latlng = New LatLng(prjGetYToLat(nY, mnZoom), prjGetXToLng(nX, mnZoom))
+                typRct.point = GetLatLngToPoint(picMap, typRct.latlng)
+                If rctView.IntersectsWith(New Rectangle(typRct.point, New Size(256, 256))) Then
+                    typRct.url = GetDigitalMapUrl(mnZoom, nX, nY)
+                    typRct.path = IO.Path.Combine(My.Application.Info.DirectoryPath, "MapCache", gtypMapStyle.Tile, CStr(mnZoom), CStr(nX), nY & "." & gtypMapStyle.ext)
+                    typRct.cache = IO.File.Exists(typRct.path)
+                    ReDim Preserve state.mapRect(state.mapRect.Length)
+                    state.mapRect(state.mapRect.Length - 1) = typRct
+                End If
+            Next
+        Next
+        state.cnt = state.mapRect.Length
+
+        tspLoadMap.Value = 0
+        bgWorker.RunWorkerAsync(state)
+
+    End Sub
+
+    ''' <summary>
+    ''' 地図タイルの読込中は終了まで待つ
+    ''' </summary>
+    Private Sub WaitAsyncCancel()
+        While bgWorker.IsBusy
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    '地図タイルの取得（非同期）
+    Private Sub bgWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgWorker.DoWork
+        Dim state As typState = e.Argument
+        Dim wc As New System.Net.WebClient
+        Dim i As Integer
+
+        For i = 0 To state.cnt - 1
+            If bgWorker.CancellationPending Then
+                e.Cancel = True
+                Exit For
+            End If
+            With state.mapRect(i)
+                Try
+                    If Not .cache Then
+                        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(.path))
+                        wc.DownloadFile(.url, .path)
+                    End If
+                    state.idx = i
+                    state.num = i + 1
+                    state.img = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(.path)))
+                    bgWorker.ReportProgress(CInt(state.num / state.cnt * 100), state)
+                Catch ex As Exception
+                    '取得できないタイルは空白のまま
+                End Try
+            End With
+        Next
+
+        wc.Dispose()
+    End Sub
+
+    '地図タイルの描画
+    Private Sub bgWorker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgWorker.ProgressChanged
+        Dim state As typState = e.UserState
+        Dim g As Graphics
+        Dim rctT As Rectangle
+        Dim attr As New Imaging.ImageAttributes
+
+        rctT = New Rectangle(state.mapRect(state.idx).point, New Size(256, 256))
+        g = Graphics.FromImage(picMap.Image)
+        If gtypMapStyle.mon Then
+            'モノトーン表示
+            attr.SetColorMatrix(New Imaging.ColorMatrix(New Single()() { _
+                New Single() {0.299, 0.299, 0.299, 0, 0}, _
+                New Single() {0.587, 0.587, 0.587, 0, 0}, _
+                New Single() {0.114, 0.114, 0.114, 0, 0}, _
+                New Single() {0, 0, 0, 1, 0}, _
+                New Single() {0, 0, 0, 0, 1}}))
+        End If
+        g.DrawImage(state.img, rctT, 0, 0, state.img.Width, state.img.Height, GraphicsUnit.Pixel, attr)
+        g.Dispose()
+        state.img.Dispose()
+
+        tspLoadMap.Value = e.ProgressPercentage
+        picMap.Refresh()
+    End Sub
+
+    '地図タイルの読込終了
+    Private Sub bgWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorker.RunWorkerCompleted
+        If e.Cancelled Then Exit Sub
+
+        mMapLast = New Bitmap(picMap.Image)
+        tspLoadMap.Value = 0
+
+        PlotData(picData)
+        ViewScale(0)
+    End Sub
+
+    ''' <summary>
+    ''' 全レイヤーのプロット（マンションデータ、ユーザーテーブルの順）
+    ''' </summary>
+    Private Sub PlotData(ByVal pic As PictureBox)
+        Dim dtLayer As DataTable
+        Dim dt As DataTable
+        Dim tUser As typUserData
+        Dim row As DataRow
+        Dim sTbl As String
+
+        dtLayer = OledbGetDataTable(cn, "SELECT [sysUserTable].* FROM [sysLayer] INNER JOIN [sysUserTable] ON [sysLayer].[ID] = [sysUserTable].[ID] ORDER BY [sysLayer].[Sort]")
+
+        'マンションデータ（プロット情報配列を初期化）
+        For Each row In dtLayer.Select("[TableName] = 'マンションデータ'")
+            DrawPlot(pic, mdtProperty, "マンションデータ", GetUserDataFromRow(row))
+        Next
+
+        For Each row In dtLayer.Rows
+            sTbl = row("TableName")
+            If sTbl = "マンションデータ" Or Not OledbExistTable(cn, sTbl) Then Continue For
+            tUser = GetUserDataFromRow(row)
+
+            dt = OledbGetDataTable(cn, "SELECT [" & sTbl & "].*, [" & tUser.FieldLatitude & "] AS [LabelLatitude], [" & tUser.FieldLongitude & "] AS [LabelLongitude] FROM [" & sTbl & "]")
+            SetUserLabelPosition(dt, sTbl, tUser.FieldID)
+
+            'ユーザーデータの絞込み
+            If sTbl = toolUserTable.Text And Not IsNothing(mdtUser) Then
+                dt.DefaultView.RowFilter = mdtUser.DefaultView.RowFilter
+                dt = dt.DefaultView.ToTable
+            End If
+
+            DrawPlot(pic, dt, sTbl, tUser)
+        Next
+    End Sub
+
+    'sysUserTableの行からプロット設定を取得
+    Private Function GetUserDataFromRow(ByVal row As DataRow) As typUserData
+        With GetUserDataFromRow
+            .TableName = row("TableName")
+            .PlotColor = row("PlotColor")
+            .PlotSize = row("PlotSize")
+            .FontName = row("FontName")
+            .FontColor = row("FontColor")
+            .FontSize = row("FontSize")
+            .LabelColor = row("LabelColor")
+            .FieldID = row("IDField")
+            .FieldLatitude = row("LatField")
+            .FieldLongitude = row("LngField")
+            .FieldCaption = row("CaptionField")
+            .FieldPersonal = row("PersonalField")
+        End With
+    End Function
+
+    '移動済みラベルの位置をsysLabelから設定
+    Private Sub SetUserLabelPosition(ByVal dt As DataTable, ByVal sTbl As String, ByVal sFldID As String)
+        Dim cmd As OleDbCommand
+        Dim dr As OleDbDataReader
+        Dim dicLabel As New Dictionary(Of String, LatLng)
+        Dim row As DataRow
+
+        cmd = cn.CreateCommand
+        cmd.CommandText = "SELECT [ID], [Latitude], [Longitude] FROM [sysLabel] WHERE [TableName] = ?"
+        cmd.Parameters.AddWithValue("TableName", sTbl)
+        dr = cmd.ExecuteReader
+        While dr.Read
+            dicLabel(CStr(dr("ID"))) = New LatLng(dr("Latitude"), dr("Longitude"))
+        End While
+        dr.Close()
+
+        For Each row In dt.Rows
+            If dicLabel.ContainsKey(CStr(row(sFldID))) Then
+                row("LabelLatitude") = dicLabel(CStr(row(sFldID))).Lat
+                row("LabelLongitude") = dicLabel(CStr(row(sFldID))).Lng
+            End If
+        Next
+    End Sub
+
+#End Region
+
+#Region " マップのマウス操作 "
+
+    Private Sub picData_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picData.MouseDown
+        Dim n As Integer
+
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        mpntMouse = e.Location
+
+        If toolSelect.Checked Then
+            If HitTest(mRctLbl, e.Location, n) Then
+                'ラベル移動の開始
+                mrctMov = mRctLbl(n)
+                mpntOffset = New Point(e.X - mrctMov.rct.X, e.Y - mrctMov.rct.Y)
+                mblnLblDrag = True
+            ElseIf HitTest(mRctPnt, e.Location, n) Then
+                SelectPlot(n)
+            End If
+
+        ElseIf toolMove.Checked Then
+            mblnMapDrag = True
+
+        ElseIf toolMeasure.Checked Then
+            If Not IsNothing(mrctMeasure) AndAlso HitTest(mrctMeasure, e.Location, n) Then
+                '計測点移動の開始
+                mrctMov = mrctMeasure(n)
+                mrctMov.num = n
+                mblnMeasureDrag = True
+            Else
+                AddMeasurePoint(e.Location)
+            End If
+
+        ElseIf mDrawFigure = enmDrawMode.Circle Or mDrawFigure = enmDrawMode.Rect Then
+            SaveNowMap(True, False)
+            mblnShpDrag = True
+
+        ElseIf mDrawFigure = enmDrawMode.Polygon Then
+            If Not mblnPolygon Then
+                '新しいポリゴンの開始
+                ReDim mpntCoord(0)
+                mpathShape.Reset()
+                mblnPolygon = True
+                DrawRubberBandLine(e.Location, True)
+            Else
+                DrawRubberBandLine(e.Location, False)
+            End If
+        End If
+    End Sub
+
+    Private Sub picData_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picData.MouseMove
+        If e.Button <> MouseButtons.Left Then Exit Sub
+
+        If mblnLblDrag Then
+            DrawMoveBox(New Point(e.X - mpntOffset.X, e.Y - mpntOffset.Y))
+        ElseIf mblnMeasureDrag Then
+            MoveMeasurePoint(New Point(e.X, e.Y + tolStrip.Height + MenuStrip.Height))
+        ElseIf mblnShpDrag Then
+            If mDrawFigure = enmDrawMode.Circle Then
+                DrawRubberBandtmpCircle(e.Location)
+            ElseIf mDrawFigure = enmDrawMode.Rect Then
+                DrawRubberBandtmpRect(e.Location)
+            End If
+        End If
+    End Sub
+
+    Private Sub picData_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picData.MouseUp
+        Dim nX As Integer, nY As Integer
+
+        If mblnLblDrag Then
+            mblnLblDrag = False
+            If e.Location <> mpntMouse Then
+                mrctMov.rct.Location = New Point(e.X - mpntOffset.X, e.Y - mpntOffset.Y)
+                RedrawMoveLabel()
+            End If
+
+        ElseIf mblnMapDrag Then
+            mblnMapDrag = False
+            nX = e.X - mpntMouse.X
+            nY = e.Y - mpntMouse.Y
+            If nX = 0 And nY = 0 Then Exit Sub
+            'ドラッグ分だけ中心を移動
+            mCenterLL = GetMovedCenterLatLng(picMap.Width / 2 - nX, picMap.Height / 2 - nY, mnZoom)
+            DrawMap(False)
+            If mExistFigure <> enmDrawMode.Normal Then CheckContainsShape(nX, nY, 0, False)
+
+        ElseIf mblnMeasureDrag Then
+            mblnMeasureDrag = False
+            RedrawMeasurePoint()
+
+        ElseIf mblnShpDrag Then
+            mblnShpDrag = False
+            LoadNowMap()
+            CheckContainsShape(0, 0, 0, True)
+        End If
+    End Sub
+
+    Private Sub picData_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles picData.DoubleClick
+        Dim n As Integer
+
+        If toolSelect.Checked Then
+            If HitTest(mRctPnt, mpntMouse, n) Then OpenPlotInfo(n)
+
+        ElseIf mDrawFigure = enmDrawMode.Polygon And mblnPolygon Then
+            'ポリゴンの確定
+            mblnPolygon = False
+            CheckContainsShape(0, 0, 0, True)
+        End If
+    End Sub
+
+    Private Sub picData_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picData.MouseClick
+        Dim nHit() As Integer = Nothing
+        Dim tSel As typSelInfo
+
+        If Not toolInfo.Checked Or e.Button <> MouseButtons.Left Then Exit Sub
+        If Not HitTestArray(mRctPnt, e.Location, nHit) Then Exit Sub
+
+        If nHit.Length = 1 Then
+            OpenPlotInfo(nHit(0))
+        Else
+            '重なっているプロットから選択
+            tSel = SelectPlotInfo(nHit)
+            If Not tSel.cancel Then OpenPlotInfo(tSel.idx)
+        End If
+    End Sub
+
+    '計測ツールの選択時は計測点を初期化
+    Private Sub toolMeasure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolMeasure.Click
+        mpntCoord = Nothing
+        mrctMeasure = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' 計測点の追加
+    ''' </summary>
+    Private Sub AddMeasurePoint(ByVal p As Point)
+        Dim n As Integer = 0
+        Dim i As Integer
+
+        If Not IsNothing(mrctMeasure) Then n = mrctMeasure.Length
+        ReDim Preserve mpntCoord(n)
+        ReDim Preserve mrctMeasure(n)
+        mpntCoord(n) = p
+        mrctMeasure(n).rct = New Rectangle(p.X - 5, p.Y - 5, 10, 10)
+        mrctMeasure(n).visible = True
+
+        '計測パスの生成
+        mpathShape.Reset()
+        For i = 1 To n
+            mpathShape.AddLine(mpntCoord(i - 1), mpntCoord(i))
+        Next
+
+        If n > 0 Then
+            RedrawMeasurePoint()
+        Else
+            DrawMeasurePoint()
+            picMap.Refresh()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' プロットの選択（選択色表示と一覧の選択行）
+    ''' </summary>
+    Private Sub SelectPlot(ByVal n As Integer)
+        Dim sfldID As String = ""
+
+        With mRctPnt(n)
+            SelectPlotDataColorChange(.id, .table)
+            If .table = "マンションデータ" Then
+                mstrSelectPropertyID = .id
+                SetPropertyDataGrid(.id)
+            ElseIf .table = toolUserTable.Text Then
+                mstrSelectUserID = .id
+                GetUserTableSelectField(.table, sfldID)
+                SyncSortedDataGrid(dgvUserTable, .id, sfldID)
+            End If
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' プロットの情報表示
+    ''' </summary>
+    Private Sub OpenPlotInfo(ByVal n As Integer)
+        Dim tSel As New typSelInfo
+
+        tSel.idx = n
+        tSel.sid = mRctPnt(n).id
+        tSel.table = mRctPnt(n).table
+        tSel.latlng = mRctPnt(n).latlng
+        If tSel.table = "マンションデータ" Then
+            OpenInfoWindow(tSel)
+        Else
+            OpenInfoUser(tSel)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' 重なっているプロットの選択ダイアログ
+    ''' </summary>
+    Private Function SelectPlotInfo(ByVal nHit() As Integer) As typSelInfo
+        Dim frm As New Form
+        Dim lst As New ListBox
+        Dim cmdOK As New Button
+        Dim i As Integer
+
+        frm.Text = "情報を表示するデータの選択"
+        frm.FormBorderStyle = FormBorderStyle.FixedDialog
+        frm.StartPosition = FormStartPosition.CenterParent
+        frm.ClientSize = New Size(260, 180)
+        lst.SetBounds(5, 5, 250, 140)
+        For i = 0 To nHit.Length - 1
+            lst.Items.Add(mRctPnt(nHit(i)).table & " : " & mRctPnt(nHit(i)).str)
+        Next
+        lst.SelectedIndex = 0
+        cmdOK.SetBounds(175, 150, 80, 25)
+        cmdOK.Text = "OK"
+        cmdOK.DialogResult = DialogResult.OK
+        frm.AcceptButton = cmdOK
+        frm.Controls.AddRange(New Control() {lst, cmdOK})
+
+        SelectPlotInfo.cancel = (frm.ShowDialog(Me) <> DialogResult.OK)
+        SelectPlotInfo.idx = nHit(lst.SelectedIndex)
+        frm.Dispose()
+    End Function
 
 #End Region
 
