@@ -42,15 +42,16 @@ Public MustInherit Class MainFormTest
     '住所APIと地図タイルの代替サーバー（テスト実行中に１つ）
     Private Shared Sub StartServer()
         If Not IsNothing(mprcServer) Then Exit Sub
+        Dim sPort As String = If(Environment.GetEnvironmentVariable("RDM_STUB_PORT"), "18089")
         Dim sExe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(MainFormTest).Assembly.Location), _
                                   "..", "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "ResearchDataMapStub.exe"))
-        mprcServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ 18089") With {.UseShellExecute = False})
+        mprcServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & sPort) With {.UseShellExecute = False})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() mprcServer.Kill()
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:18089")
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & sPort)
         For i As Integer = 1 To 100
             Try
                 Using wc As New System.Net.WebClient
-                    wc.DownloadData("http://localhost:18089/tiles/std/1/0/0.png")
+                    wc.DownloadData("http://localhost:" & sPort & "/tiles/std/1/0/0.png")
                 End Using
                 Exit Sub
             Catch ex As Exception
