@@ -60,7 +60,7 @@ Public MustInherit Class MainFormTest
         Next
     End Sub
 
-    '地図の読込終了まで待つ
+    '地図の読込終了まで待つ（地図を描き直したテストは終了前に呼ぶ：読込中に終わると xunit が完了を待ち続ける）
     Protected Sub WaitMap()
         Dim bgw As System.ComponentModel.BackgroundWorker = frm.bgWorker
         Do
