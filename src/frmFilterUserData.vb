@@ -93,7 +93,8 @@ Public Class frmFilterUserData
             End If
         Next
 
-        sRtn = Join(sWrk, " AND ")
+        '組ごとに括弧で囲む（OR より AND が先に結び付くため）
+        sRtn = Join(sWrk, ") AND (")
 
         If sRtn <> "" Then
             sRtn = "(" & sRtn & ")"

@@ -435,9 +435,8 @@ Public Class frmLayer
 
         If IsNothing(dgvLayer.CurrentRow) Then Exit Sub
 
-        ' The grid row index is used directly as the array index, following the row-order rule in
-        ' SetArrayUserData.
-        nIndex = dgvLayer.CurrentRow.Index
+        ' 順序の変更で行の並びが読込時と変わるため、配列の位置はIDで求める
+        nIndex = GetUserDataIndex(dgvLayer.CurrentRow.Cells("ID").Value)
 
         frmDefault.UserData = mtypUserData(nIndex)
 

@@ -182,6 +182,8 @@ Partial Public Class frmMain
 
         ' The map is drawn before shapes and plots so the previewed image shows the current view.
         DrawMap(False)
+        '地図タイルの読込終了まで待つ
+        WaitAsyncCancel()
 
         If mExistFigure <> enmDrawMode.Normal Then
             CheckContainsShape(0, 0, 0, False)

@@ -283,7 +283,7 @@ Namespace Global.System.Data.OleDb
 #Region "外部ソース（Excel、テキスト）"
         ''' <summary>
         ''' 外部ソースを一時テーブルに読み込み、その名前を返す。1 行目が列名。
-        ''' 空でない値がすべて数値の列は DOUBLE、それ以外は TEXT。
+        ''' 空でない値がすべて数値の列は DOUBLE、すべて日付の列は DATETIME、それ以外は TEXT。
         ''' </summary>
         Private Function LoadExternal(ByVal mt As Match) As String
             Dim lstRows As List(Of Object())
@@ -295,6 +295,8 @@ Namespace Global.System.Data.OleDb
             Dim dbl As Double
             Dim nCol As Integer
             Dim bNumber() As Boolean
+            Dim bDate() As Boolean
+            Dim dtm As Date
 
             If mt.Groups(1).Value.ToUpper = "TEXT" Then
                 lstRows = ReadCsv(Path.Combine(sPath, mt.Groups(3).Value))
@@ -307,12 +309,14 @@ Namespace Global.System.Data.OleDb
 
             nCol = lstRows(0).Length
             ReDim bNumber(nCol - 1)
+            ReDim bDate(nCol - 1)
             For i As Integer = 0 To nCol - 1
                 bNumber(i) = True
+                bDate(i) = True
                 For r As Integer = 1 To lstRows.Count - 1
-                    If GetValue(lstRows(r), i) <> "" AndAlso Not TryGetNumber(lstRows(r)(i), dbl) Then
-                        bNumber(i) = False
-                        Exit For
+                    If GetValue(lstRows(r), i) <> "" Then
+                        If Not TryGetNumber(lstRows(r)(i), dbl) Then bNumber(i) = False
+                        If Not TryGetDate(lstRows(r)(i), dtm) Then bDate(i) = False
                     End If
                 Next
                 sName = GetValue(lstRows(0), i)
@@ -321,7 +325,7 @@ Namespace Global.System.Data.OleDb
                     sFields &= ", "
                     sValues &= ", "
                 End If
-                sFields &= "[" & sName & "] " & IIf(bNumber(i), "DOUBLE", "TEXT")
+                sFields &= "[" & sName & "] " & IIf(bNumber(i), "DOUBLE", IIf(bDate(i), "DATETIME", "TEXT"))
                 sValues &= "@p" & i
             Next
 
@@ -336,6 +340,9 @@ Namespace Global.System.Data.OleDb
                     ElseIf bNumber(i) Then
                         Call TryGetNumber(lstRows(r)(i), dbl)
                         vValues(i) = dbl
+                    ElseIf bDate(i) Then
+                        Call TryGetDate(lstRows(r)(i), dtm)
+                        vValues(i) = dtm
                     Else
                         vValues(i) = GetValue(lstRows(r), i)
                     End If
@@ -361,6 +368,14 @@ Namespace Global.System.Data.OleDb
             Return Double.TryParse(Convert.ToString(v), NumberStyles.Float, CultureInfo.InvariantCulture, dbl)
         End Function
 
+        Private Function TryGetDate(ByVal v As Object, ByRef dtm As Date) As Boolean
+            If TypeOf v Is Date Then
+                dtm = CDate(v)
+                Return True
+            End If
+            Return Date.TryParse(Convert.ToString(v), dtm)
+        End Function
+
         ' CSV（UTF-8、"" 囲み可）
         Private Function ReadCsv(ByVal sFile As String) As List(Of Object())
             Dim lstRows As New List(Of Object())
@@ -374,7 +389,7 @@ Namespace Global.System.Data.OleDb
             Return lstRows
         End Function
 
-        ' Excel シート（.xls/.xlsx）。数値セルは Double、それ以外は文字列、空行は読まない
+        ' Excel シート（.xls/.xlsx）。数値セルは Double（日付書式なら Date）、それ以外は文字列、空行は読まない
         Private Function ReadExcel(ByVal sFile As String, ByVal sSheet As String) As List(Of Object())
             Dim lstRows As New List(Of Object())
             Dim wb As IWorkbook
@@ -414,6 +429,7 @@ Namespace Global.System.Data.OleDb
             If typ = CellType.Formula Then typ = cell.CachedFormulaResultType
             Select Case typ
                 Case CellType.Numeric
+                    If DateUtil.IsCellDateFormatted(cell) Then Return cell.DateCellValue
                     Return cell.NumericCellValue
                 Case CellType.String
                     Return cell.StringCellValue
