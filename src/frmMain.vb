@@ -538,7 +538,7 @@ Partial Public Class frmMain
         ' AddPolygon adds one path point per vertex, so path indices match mpntCoord. Writing the
         ' scaled points back makes the next zoom or pan start from the current screen positions.
         ' The Single values are rounded to whole pixels.
-        For p = 0 To mpathShape.PointCount - 1
+        For p = 0 To UBound(mpntCoord)                                          'MonoのAddPolygonは始点を閉じる点として加えるため頂点数で回す
             mpntCoord(p).X = mpathShape.PathPoints(p).X
             mpntCoord(p).Y = mpathShape.PathPoints(p).Y
         Next
