@@ -805,6 +805,7 @@ Partial Public Class frmMain
                 mCenterLL.Lng = .CurrentRow.Cells(sLng).Value
 
                 DrawMap(False)
+                WaitAsyncCancel()       '地図の読込後にプロットが描き直されるため、読込を待ってから選択色にする
                 If mExistFigure <> enmDrawMode.Normal Then
                     ptMovCntr = GetLatLngToPoint(picMap, mCenterLL)
                     ' Shapes are shifted by the pixel distance between the new centre and the

@@ -1207,6 +1207,7 @@ Partial Public Class frmMain
         Dim row As DataRow
         Dim sTbl As String
 
+        mnLastPnt = 0                                       'プロット情報配列を作り直すため選択色の位置も初期化
         dtLayer = OledbGetDataTable(cn, "SELECT [sysUserTable].* FROM [sysLayer] INNER JOIN [sysUserTable] ON [sysLayer].[ID] = [sysUserTable].[ID] ORDER BY [sysLayer].[Sort]")
 
         'マンションデータ（プロット情報配列を初期化）

@@ -18,7 +18,7 @@ Module mdlGeneral
                 If dgv.Columns(sField).Visible Then
                     dgv.CurrentCell = row.Cells(sField)
                 Else
-                    dgv.CurrentCell = row.Cells(dgv.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index)
+                    dgv.CurrentCell = row.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
                 End If
                 row.Selected = True
                 dgv.FirstDisplayedScrollingRowIndex = row.Index

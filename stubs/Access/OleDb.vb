@@ -506,7 +506,12 @@ Namespace Global.System.Data.OleDb
 
         Default Public ReadOnly Property Item(ByVal sName As String) As Object
             Get
-                Return mdr(sName)
+                Dim n As Integer = mdr.GetOrdinal(sName)
+                ' 括弧で囲んだ結合の中の同名の列は、SQLite では「名前:番号」になる（Access は元の名前）
+                For i As Integer = 0 To mdr.FieldCount - 1
+                    If n < 0 AndAlso String.Compare(Regex.Replace(mdr.GetName(i), ":\d+$", ""), sName, True) = 0 Then n = i
+                Next
+                Return mdr(n)
             End Get
         End Property
 

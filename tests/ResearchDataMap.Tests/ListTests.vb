@@ -1,0 +1,74 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' 物件一覧：クリック、ダブルクリック、ソート、一覧とユーザーデータの表示切替
+''' </summary>
+Public Class ListTests
+    Inherits MainFormTest
+
+    '一覧の指定IDの行をクリックする
+    Private Sub ClickRow(ByVal dgv As DataGridView, ByVal sID As String, Optional ByVal sEvent As String = "Click")
+        For Each row As DataGridViewRow In dgv.Rows
+            If row.Cells("ID").Value = sID Then dgv.CurrentCell = row.Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+        Next
+        Mouse(dgv, sEvent, 0, 0)
+    End Sub
+
+    <Fact>
+    Public Sub ClickCentresHighlightsAndListsTermsDoubleClicksOpenInfoAndTerm()
+        ClickRow(frm.dgvProperty, "M012")
+        WaitMap()
+        Assert.Equal(New ResearchDataMap.LatLng(35.6105, 139.6705), GetPrivate(frm, "mCenterLL"))
+        Assert.Equal(2, frm.dgvTerm.Rows.Count)
+        Assert.Equal("M012-2", frm.dgvTerm.Rows(0).Cells("ID").Value)
+        '選択した物件のプロットが黄色
+        Dim rct As Rectangle = CType(GetPrivate(frm, "mRctPnt"), Array).Cast(Of Object).Single(Function(o) o.id = "M012").rct
+        Dim bmp As Bitmap = frm.picData.Image
+        Assert.Equal(Color.Yellow.ToArgb, bmp.GetPixel(rct.X + rct.Width \ 2, rct.Y + rct.Height \ 2).ToArgb)
+
+        Dim sName As String = Nothing
+        OnDialog(Sub() ClickRow(frm.dgvProperty, "M012", "DoubleClick"),
+                 Sub(f)
+                     sName = CType(f, ResearchDataMap.frmInfo).txtProperty.Text
+                     f.Close()
+                 End Sub)
+        Assert.Equal("自由が丘ブランシェ", sName)
+
+        OnDialog(Sub() ClickRow(frm.dgvTerm, "M012-1", "DoubleClick"),
+                 Sub(f)
+                     sName = CType(f, ResearchDataMap.frmTerm).txtTermName.Text
+                     f.Close()
+                 End Sub)
+        Assert.Equal("第1期", sName)
+    End Sub
+
+    <Fact>
+    Public Sub SortKeepsTheSelectedApartment()
+        ClickRow(frm.dgvProperty, "M007")
+        WaitMap()
+        frm.dgvProperty.Sort(frm.dgvProperty.Columns("物件名"), ListSortDirection.Descending)
+        Assert.Equal("M007", frm.dgvProperty.CurrentRow.Cells("ID").Value)
+        Assert.True(frm.dgvProperty.CurrentRow.Selected)
+        Assert.NotEqual(6, frm.dgvProperty.CurrentRow.Index)
+    End Sub
+
+    <Fact>
+    Public Sub ListAndUserDataPanelsFoldAndUnfold()
+        Dim blnList As Boolean = frm.SplitContainer2.Visible
+        Dim blnUser As Boolean = frm.pnlUserData.Visible
+        frm.cmdListView.PerformClick()
+        Assert.Equal(Not blnList, frm.SplitContainer2.Visible)
+        Assert.Equal(If(blnList, "↑", "↓"), frm.cmdListView.Text)
+        frm.cmdListView.PerformClick()
+        Assert.Equal(blnList, frm.SplitContainer2.Visible)
+        Assert.Equal(If(blnList, "↓", "↑"), frm.cmdListView.Text)
+        frm.cmdUserView.PerformClick()
+        Assert.Equal(Not blnUser, frm.pnlUserData.Visible)
+        Assert.Equal(If(blnUser, "←", "→"), frm.cmdUserView.Text)
+        frm.cmdUserView.PerformClick()
+        Assert.Equal(blnUser, frm.pnlUserData.Visible)
+        Assert.Equal(If(blnUser, "→", "←"), frm.cmdUserView.Text)
+        WaitMap()
+    End Sub
+
+End Class
