@@ -989,7 +989,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If bgWorker.IsBusy Then bgWorker.CancelAsync()
+        '地図の読込を中断し、終了を待ってから切断
+        bgWorker.CancelAsync()
+        WaitAsyncCancel()
         cn.Close()
     End Sub
 
