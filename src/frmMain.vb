@@ -334,18 +334,7 @@ Partial Public Class frmMain
         ' Rubber-band previews are skipped while the background worker runs.
         If bgWorker.IsBusy() Then Exit Sub
 
-        '左上座標の計算
-        If mpntMouse.X > p.X Then
-            pntR.X = p.X
-        Else
-            pntR.X = mpntMouse.X - (p.X - mpntMouse.X)
-        End If
-        If mpntMouse.Y > p.Y Then
-            pntR.Y = p.Y
-        Else
-            pntR.Y = mpntMouse.Y - (p.Y - mpntMouse.Y)
-        End If
-
+        '例：(100,100) で押して (130,110) まで動かした場合
         ' The size is twice the larger axis offset, so the example above gives a 60 x 60 box and
         ' the ellipse is always a circle.
         x = Math.Abs(mpntMouse.X - p.X) * 2
@@ -355,6 +344,10 @@ Partial Public Class frmMain
         Else
             new_width = y
         End If
+
+        '左上座標の計算（押した点が円の中心。上の例では (70,70)）
+        pntR.X = mpntMouse.X - new_width \ 2
+        pntR.Y = mpntMouse.Y - new_width \ 2
 
         '画面初期化
         LoadNowMap()
@@ -942,11 +935,13 @@ Partial Public Class frmMain
             ' plots can cover it.
             For i = 0 To UBound(mRctPnt)
                 tmpBrs = New SolidBrush(Color.FromArgb(mRctPnt(i).Color))
-                If mRctPnt(i).visible Then                                          'デフォルトプロットの表示・非表示設定対応
+                If mRctPnt(i).visible And toolMarker.Checked Then                   'デフォルトプロットの表示・非表示設定対応（マーカー表示）
                     g.FillEllipse(tmpBrs, mRctPnt(i).rct)                               'デフォルトデータの描画
                 End If
-                DrawLeaderLine(g, mRctPnt(i), mRctLbl(i))                           '引き出し線描画
-                DrawLabel(g, mRctLbl(i))                                            'ラベル描画
+                If toolLabel.Checked Then                                           'ラベル表示
+                    DrawLeaderLine(g, mRctPnt(i), mRctLbl(i))                           '引き出し線描画
+                    DrawLabel(g, mRctLbl(i))                                            'ラベル描画
+                End If
 
             Next
 

@@ -96,11 +96,12 @@ Public Class MouseToolTests
         Dim a As frmMain.typRect = LonelyApartment()
         Dim c As Point = Centre(a)
 
+        '円は押した点が中心：物件（の左上）の 12 px 下で押し、横に 20 px 引く
         frm.toolCircle.PerformClick()
         WaitMap()
-        Mouse(frm.picData, "MouseDown", c.X, c.Y)
-        Mouse(frm.picData, "MouseMove", c.X + 20, c.Y + 20)
-        Mouse(frm.picData, "MouseUp", c.X + 20, c.Y + 20)
+        Mouse(frm.picData, "MouseDown", a.rct.X, a.rct.Y + 12)
+        Mouse(frm.picData, "MouseMove", a.rct.X + 20, a.rct.Y + 12)
+        Mouse(frm.picData, "MouseUp", a.rct.X + 20, a.rct.Y + 12)
         Assert.Equal({a.id}, ListedIDs)
 
         frm.toolRect.PerformClick()
@@ -120,6 +121,33 @@ Public Class MouseToolTests
         Assert.Equal({a.id}, ListedIDs)
         Assert.Equal(Color.MediumOrchid.ToArgb, frm.lblPropertyList.BackColor.ToArgb)
         WaitMap()
+    End Sub
+
+    '矩形内の描かれた（透明でない）画素の数
+    Private Function Painted(ByVal rct As Rectangle) As Integer
+        Dim bmp As Bitmap = frm.picData.Image
+        Dim n As Integer
+        For x As Integer = rct.Left To rct.Right - 1
+            For y As Integer = rct.Top To rct.Bottom - 1
+                If bmp.GetPixel(x, y).A > 0 Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub MarkerAndLabelButtonsHideAndShowPlotsAndLabels()
+        Dim a As frmMain.typRect = LonelyApartment()
+        Dim lbl As frmMain.typRect = CType(GetPrivate(frm, "mRctLbl"), frmMain.typRect()).First(Function(r) r.id = a.id)
+        Assert.True(Painted(a.rct) > 0 And Painted(lbl.rct) > 0)
+        Tool("toolMarker").PerformClick()
+        Assert.Equal(0, Painted(a.rct))
+        Assert.True(Painted(lbl.rct) > 0)
+        Tool("toolLabel").PerformClick()
+        Assert.Equal(0, Painted(lbl.rct))
+        Tool("toolMarker").PerformClick()
+        Tool("toolLabel").PerformClick()
+        Assert.True(Painted(a.rct) > 0 And Painted(lbl.rct) > 0)
     End Sub
 
     <Fact>
