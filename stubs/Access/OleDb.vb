@@ -571,6 +571,29 @@ Namespace Global.System.Data.OleDb
     End Class
 #End Region
 
+#Region "Jet の関数"
+    ''' <summary>
+    ''' ABS。Jet と同じく、数値でない文字列にはデータ型の不一致のエラーを返す（SQLite の ABS は 0 を返す）。
+    ''' SqliteFunction 属性のクラスは、Mono.Data.Sqlite が読み込み済みのアセンブリから探して各接続に登録する
+    ''' </summary>
+    <SqliteFunction(Name:="ABS", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetAbs
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Dim dbl As Double
+
+            If IsDBNull(args(0)) OrElse args(0) Is Nothing Then Return DBNull.Value
+            If TypeOf args(0) Is Long Then Return Math.Abs(CLng(args(0)))
+            If Not Double.TryParse(Convert.ToString(args(0), CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, dbl) Then
+                ' 戻り値の例外は、その文の SQL エラーになる
+                Return New InvalidCastException("抽出条件でデータ型が一致しません。")
+            End If
+            Return Math.Abs(dbl)
+        End Function
+    End Class
+#End Region
+
 #Region "プロバイダ一覧"
     Public Class OleDbEnumerator
         ''' <summary>この代替実装が受け付けるプロバイダ（列 0 が名前）</summary>

@@ -137,7 +137,18 @@ Public Class ImportTests
         Assert.DoesNotContain("このテーブル名", lstMsg(0))
         Assert.Contains("このテーブル名は既に使われています", lstMsg(1))
         Assert.Equal("指定されていない項目があります" & vbNewLine, lstMsg(2))
+        '数値でない緯度（Jet ではデータ型の不一致）
+        lstMsg = Import(MakeFile("文字.csv", New Object()() { _
+            New Object() {"ID", "名称", "緯度", "経度"}, _
+            New Object() {1, "店A", 35.62, 139.65}, _
+            New Object() {2, "店B", "abc", 139.68}}), _
+            Sub(f)
+                f.cmdImport.PerformClick()
+                f.cmdClose.PerformClick()
+            End Sub)
+        Assert.Equal({"緯度経度フィールドが条件を満たしていません"}, lstMsg)
         Assert.Equal(0, frm.toolUserTable.Items.Count)
+        Assert.Null(ResearchDataMap.mdlOledb.OledbGetDataTable(ResearchDataMap.mdlConst.cn, "SELECT * FROM [文字]"))
     End Sub
 
 End Class
