@@ -15,6 +15,8 @@ Public Class frmPreviewMap
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
         '印刷
         If prnDialog.ShowDialog(Me) = DialogResult.OK Then
+            'プレビューが残した出力先（プレビュー用）を、プリンターへの出力に戻す
+            prnDocument.PrintController = New Printing.StandardPrintController
             prnDocument.Print()
         End If
     End Sub

@@ -103,17 +103,42 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub PrintShowsPreviewOfCurrentMap()
+    Public Sub PrintShowsPreviewOfCurrentMapAndPrintsIt()
         Dim bmp As Bitmap = Nothing
-        'プリンターの無い環境では「No printers are installed.」が出るので閉じる
+        'プリンター（CUPS の PDF キュー）は利用者の ~/PDF に PDF を書く
+        Dim sPdfDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Directory.CreateDirectory(sPdfDir)
+        Dim lstOld As String() = Directory.GetFiles(sPdfDir, "*.pdf")
+        'プレビューで印刷を押し、印刷ダイアログは OK、印刷後にプレビューを閉じる
         OnDialog(Sub() CType(GetPrivate(frm, "_toolPrint"), ToolStripButton).PerformClick(), _
                  Sub(f)
-                     If TypeOf f Is ResearchDataMap.frmPreviewMap Then bmp = GetPrivate(f, "_Image")
-                     f.DialogResult = DialogResult.Cancel
+                     If TypeOf f Is ResearchDataMap.frmPreviewMap Then
+                         bmp = GetPrivate(f, "_Image")
+                         f.BeginInvoke(Sub()
+                                           CType(f, ResearchDataMap.frmPreviewMap).cmdPrint.PerformClick()
+                                           f.Close()
+                                       End Sub)
+                     Else
+                         CType(f.AcceptButton, Button).PerformClick()
+                     End If
                  End Sub)
         Assert.Same(GetPrivate(frm, "mMapImage"), bmp)
         Assert.Equal(frm.picMap.ClientSize, bmp.Size)
         Assert.True(HasMap(bmp))
+
+        '新しい PDF（1 ページ、地図の画像入り）ができるまで待つ
+        Dim sPdf As String = ""
+        For i As Integer = 1 To 600
+            Dim sNew As String = Directory.GetFiles(sPdfDir, "*.pdf").Except(lstOld).FirstOrDefault
+            If sNew IsNot Nothing AndAlso System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(sNew)).TrimEnd.EndsWith("%%EOF") Then
+                sPdf = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(sNew))
+                Exit For
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Contains("/Count 1", sPdf)
+        Assert.Contains("/Subtype/Image", sPdf)
+        Assert.Contains("/Width " & bmp.Width, sPdf)
     End Sub
 
 End Class
