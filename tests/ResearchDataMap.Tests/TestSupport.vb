@@ -5,19 +5,55 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' テスト共通処理：代替サーバーの起動、サンプルデータベースの初期化、メイン画面の起動、
-''' ダイアログへの応答、非公開メンバーの呼び出し
+''' 住所APIと地図タイルの代替サーバー（テスト実行中に１つ。全テストの終了時に止める）
 ''' </summary>
-Public MustInherit Class MainFormTest
+Public Class StubServer
     Implements IDisposable
 
-    Private Shared mprcServer As Process
+    Private mprcServer As Process
+
+    Public Sub New()
+        Dim sPort As String = If(Environment.GetEnvironmentVariable("RDM_STUB_PORT"), "18089")
+        Dim sExe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(StubServer).Assembly.Location), _
+                                  "..", "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "ResearchDataMapStub.exe"))
+        mprcServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & sPort) With {.UseShellExecute = False})
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & sPort)
+        For i As Integer = 1 To 100
+            Try
+                Using wc As New System.Net.WebClient
+                    wc.DownloadData("http://localhost:" & sPort & "/tiles/std/1/0/0.png")
+                End Using
+                Exit Sub
+            Catch ex As Exception
+                Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mprcServer.Kill()
+        mprcServer.WaitForExit()
+    End Sub
+
+End Class
+
+<CollectionDefinition("メイン画面")>
+Public Class MainFormCollection
+    Implements ICollectionFixture(Of StubServer)
+End Class
+
+''' <summary>
+''' テスト共通処理：サンプルデータベースの初期化、メイン画面の起動、
+''' ダイアログへの応答、非公開メンバーの呼び出し
+''' </summary>
+<Collection("メイン画面")>
+Public MustInherit Class MainFormTest
+    Implements IDisposable
 
     Protected frm As ResearchDataMap.frmMain
     Protected ReadOnly sDir As String = Path.GetDirectoryName(GetType(ResearchDataMap.frmMain).Assembly.Location)
 
     Protected Sub New()
-        StartServer()
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
 
         'サンプルデータベースを初期状態に戻す
@@ -37,27 +73,6 @@ Public MustInherit Class MainFormTest
         Next
         ResearchDataMap.mdlConst.gFormSearchProperty = Nothing
         ResearchDataMap.mdlConst.gFormFilterUserData = Nothing
-    End Sub
-
-    '住所APIと地図タイルの代替サーバー（テスト実行中に１つ）
-    Private Shared Sub StartServer()
-        If Not IsNothing(mprcServer) Then Exit Sub
-        Dim sPort As String = If(Environment.GetEnvironmentVariable("RDM_STUB_PORT"), "18089")
-        Dim sExe As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(MainFormTest).Assembly.Location), _
-                                  "..", "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "ResearchDataMapStub.exe"))
-        mprcServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ " & sPort) With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() mprcServer.Kill()
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & sPort)
-        For i As Integer = 1 To 100
-            Try
-                Using wc As New System.Net.WebClient
-                    wc.DownloadData("http://localhost:" & sPort & "/tiles/std/1/0/0.png")
-                End Using
-                Exit Sub
-            Catch ex As Exception
-                Thread.Sleep(100)
-            End Try
-        Next
     End Sub
 
     '地図の読込終了まで待つ（地図を描き直したテストは終了前に呼ぶ：読込中に終わると xunit が完了を待ち続ける）
