@@ -583,8 +583,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Function Invoke(ByVal args() As Object) As Object
             Dim dbl As Double
 
-            If IsDBNull(args(0)) OrElse args(0) Is Nothing Then Return DBNull.Value
-            If TypeOf args(0) Is Long Then Return Math.Abs(CLng(args(0)))
+            If IsDBNull(args(0)) Then Return DBNull.Value
             If Not Double.TryParse(Convert.ToString(args(0), CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, dbl) Then
                 ' 戻り値の例外は、その文の SQL エラーになる
                 Return New InvalidCastException("抽出条件でデータ型が一致しません。")
