@@ -130,10 +130,8 @@ Public Class ExportTests
         Dim sPdf As String = ""
         For i As Integer = 1 To 600
             Dim sNew As String = Directory.GetFiles(sPdfDir, "*.pdf").Except(lstOld).FirstOrDefault
-            If sNew IsNot Nothing AndAlso System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(sNew)).TrimEnd.EndsWith("%%EOF") Then
-                sPdf = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(sNew))
-                Exit For
-            End If
+            If sNew IsNot Nothing Then sPdf = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(sNew))
+            If sPdf.TrimEnd.EndsWith("%%EOF") Then Exit For
             Threading.Thread.Sleep(100)
         Next
         Assert.Contains("/Count 1", sPdf)

@@ -127,6 +127,7 @@ Public Class MouseToolTests
     Private Function Painted(ByVal rct As Rectangle) As Integer
         Dim bmp As Bitmap = frm.picData.Image
         Dim n As Integer
+        rct.Intersect(New Rectangle(Point.Empty, bmp.Size))
         For x As Integer = rct.Left To rct.Right - 1
             For y As Integer = rct.Top To rct.Bottom - 1
                 If bmp.GetPixel(x, y).A > 0 Then n += 1
