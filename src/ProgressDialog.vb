@@ -100,7 +100,7 @@ Public Class ProgressDialog
 
     Public ReadOnly Property Cancel() As Boolean
         Get
-            Return mCancel
+            Return Canceled
         End Get
     End Property
 
@@ -113,7 +113,7 @@ Public Class ProgressDialog
             Throw New Exception("表示されています")
         End If
         mShow = True
-        mCancel = False
+        Canceled = False
         mEvent = New ManualResetEvent(False)
         mOwner = owner
         mThread = New Thread(AddressOf Run)
@@ -122,6 +122,7 @@ Public Class ProgressDialog
         mThread.SetApartmentState(ApartmentState.STA)
         mThread.Start()
         mEvent.WaitOne()
+        mEvent.Close()
     End Sub
 
     Private Sub Run()
@@ -132,7 +133,8 @@ Public Class ProgressDialog
         AddHandler mForm.Activated, AddressOf frmProgress_Activated
         mForm.pgBar.Minimum = mMin
         mForm.pgBar.Maximum = mMax
-        mForm.pgBar.Value = mValue
+        ' Value left at its default (0) would lie below a Minimum set above zero.
+        mForm.pgBar.Value = Math.Max(mValue, mForm.pgBar.Minimum)
         If mOwner IsNot Nothing Then
             mForm.StartPosition = FormStartPosition.Manual
             mForm.Left = mOwner.Left + (mOwner.Width - mForm.Width) \ 2
@@ -144,8 +146,11 @@ Public Class ProgressDialog
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' The form belongs to the dialog thread, so it is disposed there.
-        mForm.Invoke(New MethodInvoker(AddressOf mForm.Dispose))
+        ' The form belongs to the dialog thread, so it is disposed there. Without Show, or once
+        ' disposed, there is nothing to dispose.
+        If mForm IsNot Nothing AndAlso Not mForm.IsDisposed Then
+            mForm.Invoke(New MethodInvoker(AddressOf mForm.Dispose))
+        End If
     End Sub
 
     Public Sub SetValue()
@@ -179,7 +184,7 @@ Public Class ProgressDialog
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        mCancel = True
+        Canceled = True
     End Sub
 
     Private Sub frmProgress_FormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
@@ -187,7 +192,7 @@ Public Class ProgressDialog
         ' read through Cancel.
         If mClose = False Then
             e.Cancel = True
-            mCancel = True
+            Canceled = True
         End If
     End Sub
 

@@ -53,6 +53,7 @@ Module mdlLibraryExcel
         On Error GoTo L0
         Dim ex As Object
         ex = CreateObject("Excel.Application", "")
+        ex.Quit()
         System.Runtime.InteropServices.Marshal.ReleaseComObject(ex)
         CanExcelCreate = True
         On Error GoTo 0
@@ -113,6 +114,7 @@ L0:
         Dim sVer As String
         book = CreateObject("Excel.Application", "")
         sVer = book.Version
+        book.Quit()
         System.Runtime.InteropServices.Marshal.ReleaseComObject(book)
         On Error GoTo 0
 L0:
@@ -154,9 +156,11 @@ L0:
             sTmp = rd.GetString(0)
             If sTmp.IndexOf("Microsoft.ACE.OLEDB") >= 0 Then
                 ExistExcelAceDriver = True
+                rd.Close()
                 Exit Function
             End If
         End While
+        rd.Close()
     End Function
 
     Public Sub GetExcelObject(ByRef exl As Object, ByRef books As Object, ByRef book As Object, ByRef sheets As Object, Optional ByVal sheetcount As Integer = 1)
@@ -208,11 +212,11 @@ L0:
         ' not quit.
         exl.Visible = True
 
-        ' Case-insensitive: .xls saves as xlWorkbookNormal (-4143) and .xlsx as xlWorkbookDefault
-        ' (51).
+        ' Case-insensitive: .xls saves as xlExcel8 (56) on Excel 2007 (12) or later and as
+        ' xlWorkbookNormal (-4143) before it, and .xlsx as xlWorkbookDefault (51).
         Select Case Path.GetExtension(sFile).ToUpper
             Case ".XLS"
-                nFmt = xlWorkbookNormal
+                nFmt = IIf(CInt(exl.Version) > 11, xlExcel8, xlWorkbookNormal)
             Case ".XLSX"
                 nFmt = xlWorkbookDefault
         End Select
@@ -271,6 +275,7 @@ L0:
         System.Runtime.InteropServices.Marshal.ReleaseComObject(sheets)
         System.Runtime.InteropServices.Marshal.ReleaseComObject(book)
         System.Runtime.InteropServices.Marshal.ReleaseComObject(books)
+        exl.Quit()
         System.Runtime.InteropServices.Marshal.ReleaseComObject(exl)
 
         GetExcelSheetNames = ar
@@ -388,8 +393,6 @@ L0:
 
             .Cells(nRow, nCol).Interior.Color = nBackColor
         End With
-
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
 
     End Sub
 
@@ -536,7 +539,7 @@ L0:
         rng = sheet.Range("A2")
         ' Data starts at A2, so row 1 keeps its header. A 10x5 array fills A2:E11.
         rng.Resize(UBound(sval(0), 1) + 1, UBound(sval(0), 2) + 1).Value = sval(0)
-        For nCnt = 1 To UBound(sval(0), 2)
+        For nCnt = 1 To UBound(sval(0), 2) + 1
             sHead = sheet.Cells(1, nCnt).Value
             Select Case sHead
                 Case "物件ID"

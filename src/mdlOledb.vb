@@ -233,11 +233,11 @@ Module mdlOledb
         Dim sType As String
 
         sType = OledbGetFieldType(con, stbl, sfld)
-        ' Only strings get single quotes. Numbers, other types and "" from an unknown field come
-        ' back unchanged.
+        ' Only strings get single quotes, with any quote inside doubled. Numbers, other types and ""
+        ' from an unknown field come back unchanged.
         Select Case sType
             Case "System.String"
-                str = "'" & str & "'"
+                str = "'" & str.Replace("'", "''") & "'"
             Case "System.Int16", "System.Int32", "System.Int64", "System.Double"
             Case Else
         End Select

@@ -112,15 +112,17 @@ Public Module mdlProjection
 
 
 	Public Sub TkyToWgs(ByRef lat As Double, ByRef lng As Double)
-		' lat is shifted first, and the next line reads the shifted lat.
+		' Both lines read the original lat, kept in dblLat before lat is shifted.
+		Dim dblLat As Double = lat
 		lat = lat - (lat * 0.00010695) + (lng * 0.000017464) + 0.0046017
-		lng = lng - (lat * 0.000046038) - (lng * 0.000083043) + 0.01004
+		lng = lng - (dblLat * 0.000046038) - (lng * 0.000083043) + 0.01004
 	End Sub
 
 	Public Sub WgsToTky(ByRef lat As Double, ByRef lng As Double)
-		' As in TkyToWgs, the lng line uses the already converted lat.
+		' As in TkyToWgs, the lng line uses the original lat.
+		Dim dblLat As Double = lat
 		lat = lat + (0.000106961 * lat) - (0.000017467 * lng) - 0.004602017
-		lng = lng + (0.000046047 * lat) + (0.000083049 * lng) - 0.010041046
+		lng = lng + (0.000046047 * dblLat) + (0.000083049 * lng) - 0.010041046
 	End Sub
 
 End Module

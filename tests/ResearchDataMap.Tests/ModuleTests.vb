@@ -1,7 +1,7 @@
 Imports ResearchDataMap
 
 ''' <summary>
-''' 共通モジュールの規則（WHERE 句、コンボの一致、リンクテーブル）
+''' 共通モジュールの規則（WHERE 句と引用符、コンボの一致、リンクテーブル、進捗画面）
 ''' </summary>
 Public Class ModuleTests
     Inherits MainFormTest
@@ -13,6 +13,28 @@ Public Class ModuleTests
         Assert.Equal("WHERE [ID] = 'M001'", mdlLibrary.CheckAddWhere("WHERE [ID] = 'M001'"))
         '呼び出し元：条件付きの値取得
         Assert.Equal("ルミエール三軒茶屋", mdlOledb.OledbGetValue(mdlConst.cn, "マンションデータ", "物件名", "[ID] = 'M002'"))
+        '文字列の中の引用符
+        Assert.Null(mdlOledb.OledbGetValue(mdlConst.cn, "マンションデータ", "ID", "[物件名] = " & mdlOledb.OledbQuotedString("O'Brien", mdlConst.cn, "マンションデータ", "物件名")))
+    End Sub
+
+    <Fact>
+    Public Sub ProgressDialogShowsAboveMinimumAndDisposesSafely()
+        Call New ProgressDialog().Dispose()
+        Dim dlg As New ProgressDialog With {.Minimum = 5, .Maximum = 10}
+        'ウィンドウマネージャーの無い X では Activated が来ないため、表示された画面で起こす
+        Dim thActivate As New Threading.Thread( _
+            Sub()
+                Dim f As Form = Nothing
+                Do While f Is Nothing OrElse Not (f.IsHandleCreated AndAlso f.Visible)
+                    Threading.Thread.Sleep(50)
+                    f = GetPrivate(dlg, "mForm")
+                Loop
+                f.Invoke(New MethodInvoker(Sub() CallPrivate(f, "OnActivated", EventArgs.Empty)))
+            End Sub) With {.IsBackground = True}
+        thActivate.Start()
+        dlg.Show(frm)
+        dlg.Dispose()
+        dlg.Dispose()
     End Sub
 
     <Fact>
