@@ -327,8 +327,8 @@ Import_Error:
             sFields = sFields & "[" & dt.Columns(lIndex).ColumnName & "]"
         Next
 
-        ' One INSERT per row. Nulls are written as the literal Null, and only string and char
-        ' values are quoted.
+        ' One INSERT per row. Nulls are written as the literal Null. String and char values are
+        ' quoted, and dates are quoted as yyyy-MM-dd HH:mm:ss.
         For lRowIndex = 0 To dt.Rows.Count - 1
             strSql = "INSERT INTO [" & sTable & "] (" & sFields & ") VALUES ("
             sValues = ""
@@ -337,6 +337,8 @@ Import_Error:
                 If Not IsDBNull(dt.Rows(lRowIndex).Item(lIndex)) Then
                     If dt.Columns(lIndex).DataType.ToString = "System.Char" Or dt.Columns(lIndex).DataType.ToString = "System.String" Then
                         sValues = sValues & "'" & Replace(CStr(dt.Rows(lRowIndex).Item(lIndex)), "'", "''") & "'"
+                    ElseIf dt.Columns(lIndex).DataType.ToString = "System.DateTime" Then
+                        sValues = sValues & "'" & Format(dt.Rows(lRowIndex).Item(lIndex), "yyyy-MM-dd HH:mm:ss") & "'"
                     Else
                         sValues = sValues & CStr(dt.Rows(lRowIndex).Item(lIndex))
                     End If

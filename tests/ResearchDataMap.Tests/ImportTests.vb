@@ -151,4 +151,25 @@ Public Class ImportTests
         Assert.Null(ResearchDataMap.mdlOledb.OledbGetDataTable(ResearchDataMap.mdlConst.cn, "SELECT * FROM [文字]"))
     End Sub
 
+    <Fact>
+    Public Sub AlternativeImportKeepsDates()
+        Dim sFile As String = MakeFile("開店.csv", New Object()() { _
+            New Object() {"ID", "開店日", "緯度", "経度"}, _
+            New Object() {1, "2024/01/05 09:30", 35.62, 139.65}})
+        Dim cnUser As Object = Activator.CreateInstance(ResearchDataMap.mdlConst.cn.GetType)
+        ResearchDataMap.mdlOledb.OpenConnection(cnUser, ResearchDataMap.mdlConst.gstrUserPath)
+        '別の方式のインポート（トランザクションは引数で返る）
+        Dim args() As Object = {cnUser, Nothing, sFile, "開店.csv", "開店"}
+        Dim lstMsg As New List(Of String)
+        OnDialog(Sub() Assert.True(CallPrivate(frm, "ReImportUserData", args)), _
+                 Sub(f)
+                     lstMsg.Add(MessageText(f))
+                     f.DialogResult = DialogResult.OK
+                 End Sub)
+        Assert.Empty(lstMsg)
+        args(1).Commit()
+        Assert.Equal(#1/5/2024 9:30:00 AM#, CDate(ResearchDataMap.mdlOledb.OledbGetValue(cnUser, "開店", "開店日")))
+        ResearchDataMap.mdlOledb.CloseConnection(cnUser)
+    End Sub
+
 End Class
