@@ -500,7 +500,8 @@ Partial Public Class frmMain
             ' レコードの数だけ繰り返し
 
             For j = 0 To dt.Columns.Count - 1
-                sValueArray(i - 1, j) = CStr(dt.Rows(i - 1)(j))
+                ' A property with no term rows has DBNull term cells, written as empty cells.
+                If Not IsDBNull(dt.Rows(i - 1)(j)) Then sValueArray(i - 1, j) = CStr(dt.Rows(i - 1)(j))
                 sFieldArray(j) = sValueArray(i - 1, j)
             Next j
             SetExcelRowValue(sheets, 2, i + 1, 1, sFieldArray)

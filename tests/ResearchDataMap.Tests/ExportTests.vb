@@ -32,6 +32,7 @@ Public Class ExportTests
     <InlineData(".xls")>
     Public Sub ExcelExportWritesPropertyAndTermSheets(ByVal sExt As String)
         Dim sFile As String = Path.Combine(Path.GetTempPath, "rdm-export-" & Guid.NewGuid.ToString("N") & sExt)
+        ResearchDataMap.mdlOledb.OledbCommandExecute(ResearchDataMap.mdlConst.cn, "DELETE FROM [tblTermInfo] WHERE [BukkenID] = 'M003'")
         '進捗ダイアログ（物件、続いて期分け）は自分で閉じる
         OnDialog(Sub() frm.toolExcel.PerformClick(), Sub(f)
                                                          If Not TypeOf f Is ResearchDataMap.frmProgressDialog Then AnswerSaveFile(f, sFile)
@@ -64,6 +65,8 @@ Public Class ExportTests
         Assert.Contains(shT.MergedRegions, Function(rgn) rgn.FormatAsString = "A2:A3")
         Assert.Contains(shT.MergedRegions, Function(rgn) rgn.FormatAsString = "F2:F3")
         Assert.DoesNotContain(shT.MergedRegions, Function(rgn) rgn.FirstColumn >= 6)
+        '期の無い物件（M003）は期の列が空の１行
+        Assert.Equal({"M003", "", "M004"}, {cellText(shT, 6, 0), cellText(shT, 6, 6), cellText(shT, 7, 0)})
     End Sub
 
     <Fact>
