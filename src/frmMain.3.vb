@@ -73,8 +73,8 @@ Partial Public Class frmMain
             .Columns("BukkenID").Visible = False
             .Columns("TermNo").Visible = False
 
-            ' Needs at least one term row; with an empty result Rows(0) throws.
-            .Rows(0).Selected = True
+            ' A property with no term rows leaves the grid empty.
+            If .Rows.Count > 0 Then .Rows(0).Selected = True
         End With
 
         SetDataGridViewHeaderText(dgvTerm)

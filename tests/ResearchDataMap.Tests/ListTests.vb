@@ -43,6 +43,14 @@ Public Class ListTests
     End Sub
 
     <Fact>
+    Public Sub ClickApartmentWithoutTermsListsNoTerms()
+        ResearchDataMap.mdlOledb.OledbCommandExecute(ResearchDataMap.mdlConst.cn, "DELETE FROM [tblTermInfo] WHERE [BukkenID] = 'M003'")
+        ClickRow(frm.dgvProperty, "M003")
+        WaitMap()
+        Assert.Equal(0, frm.dgvTerm.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub SortKeepsTheSelectedApartment()
         ClickRow(frm.dgvProperty, "M007")
         WaitMap()
