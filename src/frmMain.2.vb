@@ -629,11 +629,12 @@ Partial Public Class frmMain
 
     Private Function GetSQLStringProperty(ByVal sWhr As String) As String
         ' The RIGHT JOIN keeps properties that have no saved label. Those rows fall back to the
-        ' property's own coordinates for the label position.
+        ' property's own coordinates for the label position. Only the property labels are joined,
+        ' since a user table row may have the same ID.
         GetSQLStringProperty = "SELECT [マンションデータ].*, " & _
             "IIf([sysLabel].[Latitude] IS NULL, [マンションデータ].[緯度], [Latitude]) AS [LabelLatitude], " & _
             "IIf([sysLabel].[Longitude] IS NULL, [マンションデータ].[経度], [Longitude]) AS [LabelLongitude] " & _
-            "FROM [sysLabel] RIGHT JOIN [マンションデータ] ON [sysLabel].[ID] = [マンションデータ].[ID] " & sWhr
+            "FROM (SELECT * FROM [sysLabel] WHERE [TableName] = 'マンションデータ') AS [sysLabel] RIGHT JOIN [マンションデータ] ON [sysLabel].[ID] = [マンションデータ].[ID] " & sWhr
     End Function
 
     ' ユーザーテーブル転用

@@ -91,7 +91,7 @@ Public Class MapTests
         Assert.True(mdlAdox.adoxCreateLinkTable("店舗"))
         mdlOledb.OledbCommandExecute(mdlConst.cn, "INSERT INTO [sysLayer] VALUES (1, '店舗', TRUE, TRUE, 1)")
         mdlOledb.OledbCommandExecute(mdlConst.cn, "INSERT INTO [sysUserTable] (ID, TableName, IDField, LatField, LngField, CaptionField, PersonalField, PlotColor, PlotSize, FontName, FontColor, FontSize, LabelColor) VALUES (1, '店舗', '番号', '緯度', '経度', '店名', '店名', -16776961, 10, 'Sans', -16777216, 9, -16)")
-        mdlOledb.OledbCommandExecute(mdlConst.cn, "INSERT INTO [sysLabel] VALUES ('2', '店舗', 35.633, 139.665), ('M003', 'マンションデータ', 35.639, 139.651)")
+        mdlOledb.OledbCommandExecute(mdlConst.cn, "INSERT INTO [sysLabel] VALUES ('2', '店舗', 35.633, 139.665), ('M003', 'マンションデータ', 35.639, 139.651), ('M001', '店舗', 35.6, 139.6)")
 
         frm.toolReset.PerformClick()
         WaitMap()
@@ -105,6 +105,9 @@ Public Class MapTests
         Assert.Equal(CType(CallPrivate(frm, "GetLatLngToPoint", frm.picData, New LatLng(35.633, 139.665)), Point) + New Size(5, 5), rctLbl(n).rct.Location)
         n = Array.FindIndex(rctLbl, Function(r) r.id = "M003")
         Assert.Equal(139.651, rctLbl(n).latlng.Lng)
+        '同じIDのユーザーデータのラベル位置は物件に使わない
+        Assert.Equal(12, frm.dgvProperty.Rows.Count)
+        Assert.Equal(139.6812, rctLbl(Array.FindIndex(rctLbl, Function(r) r.id = "M001")).latlng.Lng)
 
         '絞込み中のユーザーデータは絞込み後の行のみ
         CallPrivate(frm, "SetUserTableCombo")
