@@ -163,9 +163,9 @@ Partial Public Class frmMain
             Dim ext As String = IO.Path.GetExtension(sFile)
 
             Select Case ext
-                Case "bmp"
+                Case ".bmp"
                     format = Imaging.ImageFormat.Bmp
-                Case "wmf"
+                Case ".wmf"
                     format = Imaging.ImageFormat.Wmf
             End Select
 

@@ -91,6 +91,11 @@ Public Class ExportTests
             Assert.True(HasMap(bmp))
         End Using
         File.Delete(sFile)
+        'メタファイルを選ぶとビットマップでは保存しない
+        sFile = Path.ChangeExtension(sFile, ".wmf")
+        OnDialog(Sub() frm.toolSaveGraphics.PerformClick(), Sub(f) AnswerSaveFile(f, sFile))
+        Assert.NotEqual("BM", File.ReadAllText(sFile).Substring(0, 2))
+        File.Delete(sFile)
         '再描画：地図を描き直し、抽出はそのまま
         Dim imgOld As Image = frm.picMap.Image
         frm.cmiReDraw.PerformClick()
