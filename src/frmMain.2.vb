@@ -791,10 +791,10 @@ Partial Public Class frmMain
 
             ' 地図中央部の範囲
             With picMap
-                ' The inner rectangle is the middle half of the map in each direction. For an
-                ' 800x600 map it is 400x300, starting 200 and 150 in from the map's Left and Top.
-                nLeft = .Left + .Width / 4
-                nTop = .Top + .Height / 4
+                ' The inner rectangle is the middle half of the map in each direction, in the map's
+                ' own coordinates like p. For an 800x600 map it is 400x300 at (200, 150).
+                nLeft = .Width / 4
+                nTop = .Height / 4
                 nWidth = .Width / 2
                 nHeight = .Height / 2
                 rctMapIn = New Rectangle(nLeft, nTop, nWidth, nHeight)
