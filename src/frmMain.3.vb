@@ -122,7 +122,7 @@ Partial Public Class frmMain
 
     '描画されている地図イメージを取得
     Private Function GetMapGraphics() As Bitmap
-        Dim scrRect As Rectangle = picMap.RectangleToScreen(picMap.Bounds)
+        Dim scrRect As Rectangle = picMap.RectangleToScreen(picMap.ClientRectangle)
         GetMapGraphics = New Bitmap(scrRect.Width, scrRect.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim g As Graphics = Graphics.FromImage(GetMapGraphics)
