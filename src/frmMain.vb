@@ -132,6 +132,7 @@ Partial Public Class frmMain
                 fntT = GetLabelFont(tUser.FontName, tUser.FontSize)
                 ' The 1000-pixel width limit wraps longer label lines.
                 sizF = g.MeasureString(sTxt, fntT, 1000, sfmt)
+                fntT.Dispose()
 
                 'ラベルの緯度経度座標（ピクセル）
                 lllT = New LatLng(row.Item("LabelLatitude"), row.Item("LabelLongitude"))        'フィールドに定義された緯度経度情報を取得
@@ -156,8 +157,8 @@ Partial Public Class frmMain
                 'レコードごとの処理
                 j += 1
 
-                g.Dispose()
             End If
+            g.Dispose()
         Next
 
         SetLayerVisible()                       'レイヤーの表示状態を現在のレイヤー選択状況に合わせる
@@ -206,12 +207,14 @@ Partial Public Class frmMain
         ' The ARGB integer keeps its alpha, so a translucent LabelColor gives a see-through
         ' background.
         g.FillRectangle(brs, typ.rct)
+        brs.Dispose()
 
         'テキスト
         brs = New SolidBrush(Color.FromArgb(typ.FontColor))
         g.DrawString(typ.str, fnt, brs, typ.rct.Left, typ.rct.Top)
 
         brs.Dispose()
+        fnt.Dispose()
 
     End Sub
 
@@ -394,6 +397,7 @@ Partial Public Class frmMain
         g.DrawPath(pen, mpathShape)
         g.FillPath(brs, mpathShape)
 
+        pen.Dispose()
         brs.Dispose()
         g.Dispose()
 
@@ -505,7 +509,7 @@ Partial Public Class frmMain
         WaitAsyncCancel()                                                       '非同期処理中の場合、中断
 
         ' UBound 2 means three vertices, so at least four are needed before anything is drawn.
-        If UBound(mpntCoord) <= 2 Then Exit Sub                                 '頂点が少ない場合描画不要
+        If UBound(mpntCoord) <= 2 Then pen.Dispose() : brs.Dispose() : Exit Sub '頂点が少ない場合描画不要
 
         'パス追加
         g = Graphics.FromImage(picMap.Image)
@@ -537,6 +541,7 @@ Partial Public Class frmMain
         Next
 
         g.FillPath(brs, mpathShape)
+        pen.Dispose()
         brs.Dispose()
         g.Dispose()
 
@@ -942,8 +947,10 @@ Partial Public Class frmMain
                     DrawLeaderLine(g, mRctPnt(i), mRctLbl(i))                           '引き出し線描画
                     DrawLabel(g, mRctLbl(i))                                            'ラベル描画
                 End If
+                tmpBrs.Dispose()
 
             Next
+            g.Dispose()
 
             .Refresh()
         End With
