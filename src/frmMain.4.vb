@@ -157,8 +157,9 @@ Export_Process:
         '各テーブルのインデックス取得
         lMaxID = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "ID", "")) + 1
         lMaxUserTableID = CInt(mdlOledb.OledbGetMaxValue(cn, "sysUserTable", "ID", "")) + 1
-        ' This also reads MAX(ID) of sysLayer, so a new layer's Sort always equals its ID.
-        lMaxZOrder = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "ID", "")) + 1
+        ' The new layer's Sort follows the highest Sort, which swaps and deletions can leave above
+        ' MAX(ID).
+        lMaxZOrder = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "Sort", "")) + 1
 
         ' システムテーブルに書き込み開始
         trans = cn.BeginTransaction
@@ -201,6 +202,8 @@ Export_Process:
 
 System_Error:
         trans.Rollback()
+        trImport.Rollback()
+        mdlOledb.CloseConnection(cnImport)
         Exit Function
 
 Import_Error:
@@ -215,6 +218,7 @@ Import_Error:
                 GoTo Export_Process
             End If
         End If
+        mdlOledb.CloseConnection(cnImport)
 
     End Function
 
