@@ -424,7 +424,7 @@ Partial Public Class frmMain
         ' read.
         frmLayer.ShowDialog(Me)
         'キャンセル時
-        If frmLayer.UserCancel And Not frmLayer.LayerDelete Then Exit Sub
+        If frmLayer.UserCancel And Not frmLayer.LayerDelete Then frmLayer.Dispose() : Exit Sub
 
         If frmLayer.LayerDelete Then
             'レイヤー削除

@@ -126,6 +126,7 @@ Partial Public Class frmMain
         GetMapGraphics = New Bitmap(scrRect.Width, scrRect.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim g As Graphics = Graphics.FromImage(GetMapGraphics)
+        g.Dispose()
         g = Graphics.FromImage(GetMapGraphics)
         ' Copies screen pixels, so the map must be on screen and not covered by another window
         ' when this runs.
@@ -145,7 +146,7 @@ Partial Public Class frmMain
 
         mMapImage = GetMapGraphics()
 
-        fd.FileName = "地図画像_" & Format(Now, "yyyyMMddhhmmss")
+        fd.FileName = "地図画像_" & Format(Now, "yyyyMMddHHmmss")
         fd.Filter = "Windows ビットマップ(*.bmp)|*.bmp|Windows メタファイル(*.wmf)|*.wmf"
         fd.Title = "保存先のファイルを選択してください"
         fd.RestoreDirectory = True
@@ -195,6 +196,7 @@ Partial Public Class frmMain
         pviewMap.MapImage = mMapImage
 
         pviewMap.ShowDialog(Me)
+        pviewMap.Dispose()
     End Sub
 
 #End Region
