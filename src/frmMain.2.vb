@@ -424,7 +424,7 @@ Partial Public Class frmMain
         ' read.
         frmLayer.ShowDialog(Me)
         'キャンセル時
-        If frmLayer.UserCancel And Not frmLayer.LayerDelete Then Exit Sub
+        If frmLayer.UserCancel And Not frmLayer.LayerDelete Then frmLayer.Dispose() : Exit Sub
 
         If frmLayer.LayerDelete Then
             'レイヤー削除
@@ -629,11 +629,12 @@ Partial Public Class frmMain
 
     Private Function GetSQLStringProperty(ByVal sWhr As String) As String
         ' The RIGHT JOIN keeps properties that have no saved label. Those rows fall back to the
-        ' property's own coordinates for the label position.
+        ' property's own coordinates for the label position. Only the property labels are joined,
+        ' since a user table row may have the same ID.
         GetSQLStringProperty = "SELECT [マンションデータ].*, " & _
             "IIf([sysLabel].[Latitude] IS NULL, [マンションデータ].[緯度], [Latitude]) AS [LabelLatitude], " & _
             "IIf([sysLabel].[Longitude] IS NULL, [マンションデータ].[経度], [Longitude]) AS [LabelLongitude] " & _
-            "FROM [sysLabel] RIGHT JOIN [マンションデータ] ON [sysLabel].[ID] = [マンションデータ].[ID] " & sWhr
+            "FROM (SELECT * FROM [sysLabel] WHERE [TableName] = 'マンションデータ') AS [sysLabel] RIGHT JOIN [マンションデータ] ON [sysLabel].[ID] = [マンションデータ].[ID] " & sWhr
     End Function
 
     ' ユーザーテーブル転用
@@ -790,10 +791,10 @@ Partial Public Class frmMain
 
             ' 地図中央部の範囲
             With picMap
-                ' The inner rectangle is the middle half of the map in each direction. For an
-                ' 800x600 map it is 400x300, starting 200 and 150 in from the map's Left and Top.
-                nLeft = .Left + .Width / 4
-                nTop = .Top + .Height / 4
+                ' The inner rectangle is the middle half of the map in each direction, in the map's
+                ' own coordinates like p. For an 800x600 map it is 400x300 at (200, 150).
+                nLeft = .Width / 4
+                nTop = .Height / 4
                 nWidth = .Width / 2
                 nHeight = .Height / 2
                 rctMapIn = New Rectangle(nLeft, nTop, nWidth, nHeight)

@@ -73,8 +73,8 @@ Partial Public Class frmMain
             .Columns("BukkenID").Visible = False
             .Columns("TermNo").Visible = False
 
-            ' Needs at least one term row; with an empty result Rows(0) throws.
-            .Rows(0).Selected = True
+            ' A property with no term rows leaves the grid empty.
+            If .Rows.Count > 0 Then .Rows(0).Selected = True
         End With
 
         SetDataGridViewHeaderText(dgvTerm)
@@ -122,10 +122,11 @@ Partial Public Class frmMain
 
     '描画されている地図イメージを取得
     Private Function GetMapGraphics() As Bitmap
-        Dim scrRect As Rectangle = picMap.RectangleToScreen(picMap.Bounds)
+        Dim scrRect As Rectangle = picMap.RectangleToScreen(picMap.ClientRectangle)
         GetMapGraphics = New Bitmap(scrRect.Width, scrRect.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim g As Graphics = Graphics.FromImage(GetMapGraphics)
+        g.Dispose()
         g = Graphics.FromImage(GetMapGraphics)
         ' Copies screen pixels, so the map must be on screen and not covered by another window
         ' when this runs.
@@ -145,7 +146,7 @@ Partial Public Class frmMain
 
         mMapImage = GetMapGraphics()
 
-        fd.FileName = "地図画像_" & Format(Now, "yyyyMMddhhmmss")
+        fd.FileName = "地図画像_" & Format(Now, "yyyyMMddHHmmss")
         fd.Filter = "Windows ビットマップ(*.bmp)|*.bmp|Windows メタファイル(*.wmf)|*.wmf"
         fd.Title = "保存先のファイルを選択してください"
         fd.RestoreDirectory = True
@@ -163,9 +164,9 @@ Partial Public Class frmMain
             Dim ext As String = IO.Path.GetExtension(sFile)
 
             Select Case ext
-                Case "bmp"
+                Case ".bmp"
                     format = Imaging.ImageFormat.Bmp
-                Case "wmf"
+                Case ".wmf"
                     format = Imaging.ImageFormat.Wmf
             End Select
 
@@ -195,6 +196,7 @@ Partial Public Class frmMain
         pviewMap.MapImage = mMapImage
 
         pviewMap.ShowDialog(Me)
+        pviewMap.Dispose()
     End Sub
 
 #End Region
@@ -500,7 +502,8 @@ Partial Public Class frmMain
             ' レコードの数だけ繰り返し
 
             For j = 0 To dt.Columns.Count - 1
-                sValueArray(i - 1, j) = CStr(dt.Rows(i - 1)(j))
+                ' A property with no term rows has DBNull term cells, written as empty cells.
+                If Not IsDBNull(dt.Rows(i - 1)(j)) Then sValueArray(i - 1, j) = CStr(dt.Rows(i - 1)(j))
                 sFieldArray(j) = sValueArray(i - 1, j)
             Next j
             SetExcelRowValue(sheets, 2, i + 1, 1, sFieldArray)

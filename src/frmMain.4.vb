@@ -157,8 +157,9 @@ Export_Process:
         '各テーブルのインデックス取得
         lMaxID = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "ID", "")) + 1
         lMaxUserTableID = CInt(mdlOledb.OledbGetMaxValue(cn, "sysUserTable", "ID", "")) + 1
-        ' This also reads MAX(ID) of sysLayer, so a new layer's Sort always equals its ID.
-        lMaxZOrder = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "ID", "")) + 1
+        ' The new layer's Sort follows the highest Sort, which swaps and deletions can leave above
+        ' MAX(ID).
+        lMaxZOrder = CInt(mdlOledb.OledbGetMaxValue(cn, "sysLayer", "Sort", "")) + 1
 
         ' システムテーブルに書き込み開始
         trans = cn.BeginTransaction
@@ -201,6 +202,8 @@ Export_Process:
 
 System_Error:
         trans.Rollback()
+        trImport.Rollback()
+        mdlOledb.CloseConnection(cnImport)
         Exit Function
 
 Import_Error:
@@ -215,6 +218,7 @@ Import_Error:
                 GoTo Export_Process
             End If
         End If
+        mdlOledb.CloseConnection(cnImport)
 
     End Function
 
@@ -327,8 +331,8 @@ Import_Error:
             sFields = sFields & "[" & dt.Columns(lIndex).ColumnName & "]"
         Next
 
-        ' One INSERT per row. Nulls are written as the literal Null, and only string and char
-        ' values are quoted.
+        ' One INSERT per row. Nulls are written as the literal Null. String and char values are
+        ' quoted, and dates are quoted as yyyy-MM-dd HH:mm:ss.
         For lRowIndex = 0 To dt.Rows.Count - 1
             strSql = "INSERT INTO [" & sTable & "] (" & sFields & ") VALUES ("
             sValues = ""
@@ -337,6 +341,8 @@ Import_Error:
                 If Not IsDBNull(dt.Rows(lRowIndex).Item(lIndex)) Then
                     If dt.Columns(lIndex).DataType.ToString = "System.Char" Or dt.Columns(lIndex).DataType.ToString = "System.String" Then
                         sValues = sValues & "'" & Replace(CStr(dt.Rows(lRowIndex).Item(lIndex)), "'", "''") & "'"
+                    ElseIf dt.Columns(lIndex).DataType.ToString = "System.DateTime" Then
+                        sValues = sValues & "'" & Format(dt.Rows(lRowIndex).Item(lIndex), "yyyy-MM-dd HH:mm:ss") & "'"
                     Else
                         sValues = sValues & CStr(dt.Rows(lRowIndex).Item(lIndex))
                     End If
