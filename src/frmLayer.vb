@@ -153,8 +153,9 @@ Public Class frmLayer
             strSqlCmd = "SELECT * FROM [sysUserTable] WHERE [ID] = " & CInt(mdt.Rows(i)("ID"))
 
             dt = OledbGetDataTable(cn, strSqlCmd)
-            ' A layer with no sysUserTable row keeps a default entry: ID 0 and string fields
-            ' Nothing.
+            ' Every entry carries its layer's ID, so GetUserDataIndex finds it. A layer with no
+            ' sysUserTable row keeps a default entry otherwise: string fields Nothing.
+            mtypUserData(i).ID = CInt(mdt.Rows(i)("ID"))
             If dt.Rows.Count > 0 Then
                 With mtypUserData(i)
                     .ID = dt.Rows(0)("ID")
@@ -311,6 +312,7 @@ Public Class frmLayer
         ' simply reloaded unchanged.
         If nID = 0 And strTable = "マンションデータ" Then
             MessageBox.Show("このテーブルは削除できません")
+            CloseConnection(cn)
             Return True
         End If
 
@@ -321,14 +323,16 @@ Public Class frmLayer
         strSqlCmd = "DROP TABLE [" & strTable & "]"
         If OledbCommandExecute(cn, strSqlCmd, cmdTrans) = False Then
             cmdTrans.Rollback()
+            CloseConnection(cn)
             Exit Function
         End If
 
-        'マンションパスから削除
+        'マンションパスから削除（以下の失敗時は接続を閉じ、未確定の DROP も戻す）
         cnTrans = mdlConst.cn.BeginTransaction
         ' Removes the linked table from the main database before its catalogue rows are deleted.
         If adoxDeleteLinkTable(strTable) = False Then
             cnTrans.Rollback()
+            CloseConnection(cn)
             Exit Function
         End If
 
@@ -336,6 +340,7 @@ Public Class frmLayer
         strSqlCmd = "DELETE * FROM [sysUserTable] WHERE [TableName] = '" & Replace(strTable, "'", "''") & "'"
         If OledbCommandExecute(mdlConst.cn, strSqlCmd, cnTrans) = False Then
             cnTrans.Rollback()
+            CloseConnection(cn)
             Exit Function
         End If
 
@@ -343,6 +348,7 @@ Public Class frmLayer
         strSqlCmd = "DELETE * FROM [sysLayer] WHERE [TableName] = '" & Replace(strTable, "'", "''") & "'"
         If OledbCommandExecute(mdlConst.cn, strSqlCmd, cnTrans) = False Then
             cnTrans.Rollback()
+            CloseConnection(cn)
             Exit Function
         End If
 
@@ -350,6 +356,7 @@ Public Class frmLayer
         strSqlCmd = "DELETE * FROM [sysLabel] WHERE [TableName] = '" & Replace(strTable, "'", "''") & "'"
         If OledbCommandExecute(mdlConst.cn, strSqlCmd, cnTrans) = False Then
             cnTrans.Rollback()
+            CloseConnection(cn)
             Exit Function
         End If
 
@@ -443,7 +450,10 @@ Public Class frmLayer
         frmDefault.ShowDialog(Me)
 
         ' On cancel the array entry is left untouched.
-        If frmDefault.UserCancel = True Then Exit Sub
+        If frmDefault.UserCancel = True Then
+            frmDefault.Dispose()
+            Exit Sub
+        End If
         mtypUserData(nIndex) = frmDefault.UserData
         frmDefault.Dispose()
     End Sub

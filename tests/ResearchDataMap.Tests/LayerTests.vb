@@ -115,4 +115,18 @@ Public Class LayerTests
         Assert.Equal(1, ResearchDataMap.mdlOledb.OledbGetRecordCount(ResearchDataMap.mdlConst.cn, "sysLayer"))
     End Sub
 
+    <Fact>
+    Public Sub DeleteLayerWithoutSettingsKeepsTheOtherLayersSettings()
+        Assert.Empty(Import(MakeFile("店舗.csv"), Sub(f) f.cmdImport.PerformClick()))
+        Assert.True(ResearchDataMap.mdlOledb.OledbCommandExecute(ResearchDataMap.mdlConst.cn, "DELETE * FROM [sysUserTable] WHERE [TableName] = '店舗'"))
+        Dim sLeft As String = ""
+        OnLayer(Sub(f)
+                    f.dgvLayer.CurrentCell = f.dgvLayer.Rows(1).Cells("TableName")
+                    f.cmdDelete.PerformClick()
+                    sLeft = String.Join(",", CType(GetPrivate(f, "mtypUserData"), ResearchDataMap.frmLayer.typUserData()).Select(Function(t) t.TableName))
+                    f.cmdClose.PerformClick()
+                End Sub)
+        Assert.Equal("マンションデータ", sLeft)
+    End Sub
+
 End Class
