@@ -58,25 +58,26 @@ Public Class frmInfo
         mdt = OledbGetDataTable(cn, strSQL)
         mdv = mdt.DefaultView
 
-        ' At least one row must come back or Rows(0) throws. The INNER JOIN drops an ID that has
-        ' no [マンションデータ] row, and only the first row is shown.
+        ' The INNER JOIN drops an ID that has no [マンションデータ] row. With no row the boxes stay
+        ' empty, and only the first row is shown.
+        If mdt.Rows.Count = 0 Then Exit Sub
         With mdt.Rows(0)
 
-            Me.txtProperty.Text = .Item("物件名")
-            Me.txtAddress.Text = .Item("OutlineAddress")
-            Me.txtTraffic.Text = .Item("OutlineTraffic")
-            Me.txtFloorAll.Text = .Item("OutlineFloorAll")
-            Me.txtConstruction.Text = .Item("OutlineConstruction")
-            Me.txtSiteArea.Text = .Item("OutlineSiteArea")
-            Me.txtDroit.Text = .Item("OutlineDroit")
-            Me.txtCompletion.Text = .Item("OutlineCompletion")
-            Me.txtMoveIn.Text = .Item("OutlineMoveIn")
-            Me.txtManagementForm.Text = .Item("OutlineManagementForm")
-            Me.txtManagementCompany.Text = .Item("OutlineManagementCompany")
-            Me.txtConstructionCompany.Text = .Item("OutlineConstructionCompany")
-            Me.txtOthers.Text = .Item("OutlineOthers")
-            Me.txtCompanyInfo.Text = .Item("OutlineCompanyInfo")
-            ' Only the schedule column is tested for DBNull; a null leaves its box empty.
+            Me.txtProperty.Text = .Item("物件名").ToString
+            Me.txtAddress.Text = .Item("OutlineAddress").ToString
+            Me.txtTraffic.Text = .Item("OutlineTraffic").ToString
+            Me.txtFloorAll.Text = .Item("OutlineFloorAll").ToString
+            Me.txtConstruction.Text = .Item("OutlineConstruction").ToString
+            Me.txtSiteArea.Text = .Item("OutlineSiteArea").ToString
+            Me.txtDroit.Text = .Item("OutlineDroit").ToString
+            Me.txtCompletion.Text = .Item("OutlineCompletion").ToString
+            Me.txtMoveIn.Text = .Item("OutlineMoveIn").ToString
+            Me.txtManagementForm.Text = .Item("OutlineManagementForm").ToString
+            Me.txtManagementCompany.Text = .Item("OutlineManagementCompany").ToString
+            Me.txtConstructionCompany.Text = .Item("OutlineConstructionCompany").ToString
+            Me.txtOthers.Text = .Item("OutlineOthers").ToString
+            Me.txtCompanyInfo.Text = .Item("OutlineCompanyInfo").ToString
+            ' A null column leaves its box empty (DBNull.ToString is "").
             If Not IsDBNull(.Item("OutlineSaleSchedule")) Then
                 Me.txtSchedule.Text = .Item("OutlineSaleSchedule")
             End If

@@ -33,19 +33,20 @@ Public Class frmTerm
         mdt = OledbGetDataTable(cn, sSQL)
         mdv = mdt.DefaultView
 
-        ' Only the first matching row is shown; no match makes Rows(0) throw.
+        ' Only the first matching row is shown; with no match the boxes stay empty.
+        If mdt.Rows.Count = 0 Then Exit Sub
         With mdt.Rows(0)
-            ' CStr throws on a DBNull column, so each field needs a value.
-            Me.txtTermName.Text = CStr(.Item("TermName"))
-            Me.txtFloorPrice.Text = CStr(.Item("FloorPrice"))
-            Me.txtFloorMostPrice.Text = CStr(.Item("FloorMostPrice"))
-            Me.txtFloorPlan.Text = CStr(.Item("FloorPlan"))
-            Me.txtFloorArea.Text = CStr(.Item("FloorArea"))
-            Me.txtFloorSell.Text = CStr(.Item("FloorSell"))
-            Me.txtFloorAdminCost.Text = CStr(.Item("FloorAdminCost"))
-            Me.txtFloorDeposit.Text = CStr(.Item("FloorDeposit"))
-            Me.txtFloorFunds.Text = CStr(.Item("FloorFunds"))
-            Me.txtFloorOthers.Text = CStr(.Item("FloorOthers"))
+            ' A DBNull column leaves its box empty (DBNull.ToString is "").
+            Me.txtTermName.Text = .Item("TermName").ToString
+            Me.txtFloorPrice.Text = .Item("FloorPrice").ToString
+            Me.txtFloorMostPrice.Text = .Item("FloorMostPrice").ToString
+            Me.txtFloorPlan.Text = .Item("FloorPlan").ToString
+            Me.txtFloorArea.Text = .Item("FloorArea").ToString
+            Me.txtFloorSell.Text = .Item("FloorSell").ToString
+            Me.txtFloorAdminCost.Text = .Item("FloorAdminCost").ToString
+            Me.txtFloorDeposit.Text = .Item("FloorDeposit").ToString
+            Me.txtFloorFunds.Text = .Item("FloorFunds").ToString
+            Me.txtFloorOthers.Text = .Item("FloorOthers").ToString
         End With
     End Sub
 End Class

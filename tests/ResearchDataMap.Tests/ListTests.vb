@@ -26,20 +26,32 @@ Public Class ListTests
         Dim bmp As Bitmap = frm.picData.Image
         Assert.Equal(Color.Yellow.ToArgb, bmp.GetPixel(rct.X + rct.Width \ 2, rct.Y + rct.Height \ 2).ToArgb)
 
-        Dim sName As String = Nothing
-        OnDialog(Sub() ClickRow(frm.dgvProperty, "M012", "DoubleClick"),
-                 Sub(f)
-                     sName = CType(f, ResearchDataMap.frmInfo).txtProperty.Text
-                     f.Close()
-                 End Sub)
-        Assert.Equal("自由が丘ブランシェ", sName)
+        '空 (null) の項目は空欄、無くなった概要・期は空の画面で開く
+        For Each sSql As String In New String() {"UPDATE [tblOutlineInfo] SET [OutlineOthers] = NULL WHERE [ID] = 'M012'", _
+                                                 "DELETE * FROM [tblOutlineInfo] WHERE [ID] = 'M011'", _
+                                                 "UPDATE [tblTermInfo] SET [FloorOthers] = NULL WHERE [ID] = 'M012-1'", _
+                                                 "DELETE * FROM [tblTermInfo] WHERE [ID] = 'M012-2'"}
+            Assert.True(ResearchDataMap.mdlOledb.OledbCommandExecute(ResearchDataMap.mdlConst.cn, sSql))
+        Next
+        Dim sName As String = ""
+        For Each sID As String In New String() {"M012", "M011"}
+            OnDialog(Sub() ClickRow(frm.dgvProperty, sID, "DoubleClick"),
+                     Sub(f)
+                         sName &= CType(f, ResearchDataMap.frmInfo).txtProperty.Text & "," & CType(f, ResearchDataMap.frmInfo).txtOthers.Text & "|"
+                         f.Close()
+                     End Sub)
+        Next
+        Assert.Equal("自由が丘ブランシェ,|,|", sName)
 
-        OnDialog(Sub() ClickRow(frm.dgvTerm, "M012-1", "DoubleClick"),
-                 Sub(f)
-                     sName = CType(f, ResearchDataMap.frmTerm).txtTermName.Text
-                     f.Close()
-                 End Sub)
-        Assert.Equal("第1期", sName)
+        sName = ""
+        For Each sID As String In New String() {"M012-1", "M012-2"}
+            OnDialog(Sub() ClickRow(frm.dgvTerm, sID, "DoubleClick"),
+                     Sub(f)
+                         sName &= CType(f, ResearchDataMap.frmTerm).txtTermName.Text & "," & CType(f, ResearchDataMap.frmTerm).txtFloorOthers.Text & "|"
+                         f.Close()
+                     End Sub)
+        Next
+        Assert.Equal("第1期,|,|", sName)
     End Sub
 
     <Fact>
