@@ -85,7 +85,7 @@ Public Class frmLayerDetail
         If Not IsNumeric(cmbPlotSize.Text) Or Not IsNumeric(cmbFontSize.Text) Then
             strMsg &= "サイズは数値で指定してください" & vbCrLf
         Else
-            If CInt(cmbPlotSize.Text) < 0 Or CInt(cmbFontSize.Text) < 0 Then
+            If CDbl(cmbPlotSize.Text) <= 0 Or CDbl(cmbFontSize.Text) <= 0 Then
                 strMsg &= "サイズは正の値で指定してください" & vbCrLf
             End If
         End If
@@ -410,17 +410,19 @@ Public Class frmLayerDetail
     Private Overloads Function GetSelectColor(ByVal lbl As Label) As Integer
 
         'カラーダイアログ表示
-        With New ColorDialog
-            .Color = lbl.BackColor
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                lbl.BackColor = .Color
-            End If
+        Using dlg As New ColorDialog
+            With dlg
+                .Color = lbl.BackColor
+                If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                    lbl.BackColor = .Color
+                End If
 
-            ' If the dialog is cancelled, this is the colour set from the label, so the stored
-            ' value does not change.
-            Return .Color.ToArgb
+                ' If the dialog is cancelled, this is the colour set from the label, so the stored
+                ' value does not change.
+                Return .Color.ToArgb
 
-        End With
+            End With
+        End Using
 
     End Function
 
@@ -451,8 +453,10 @@ Public Class frmLayerDetail
     Private Sub cmbFontSize_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFontSize.TextChanged
 
         ' TextChanged fires on every keystroke, so text that is not numeric yet is ignored and the
-        ' last numeric size is kept.
+        ' last numeric size is kept. So is a number past the Integer range, or a size of 0 or less,
+        ' with which no font can be made.
         If Not IsNumeric(cmbFontSize.Text) Then Exit Sub
+        If Math.Abs(CDbl(cmbFontSize.Text)) > Integer.MaxValue OrElse CInt(cmbFontSize.Text) <= 0 Then Exit Sub
 
         mtypUserData.FontSize = CInt(cmbFontSize.Text)
         Call DrawLegend()
@@ -468,6 +472,7 @@ Public Class frmLayerDetail
     Private Sub cmbPlotSize_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPlotSize.TextChanged
 
         If Not IsNumeric(cmbPlotSize.Text) Then Exit Sub
+        If Math.Abs(CDbl(cmbPlotSize.Text)) > Integer.MaxValue Then Exit Sub
         mtypUserData.PlotSize = CInt(cmbPlotSize.Text)
         Call DrawLegend()
 
@@ -490,7 +495,8 @@ Public Class frmLayerDetail
 
         If mstrLabel Is Nothing Then Exit Sub
 
-        '描画対象作成
+        '描画対象作成（前の画像は解放）
+        If Me.picLegend.Image IsNot Nothing Then Me.picLegend.Image.Dispose()
         Me.picLegend.Image = New System.Drawing.Bitmap(Me.picLegend.Width, Me.picLegend.Height)
 
         '描画対象からGraphicsオブジェクトを生成
@@ -537,17 +543,22 @@ Public Class frmLayerDetail
 
         SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(mtypUserData.PlotColor))
         g.FillEllipse(SolidBrush, rcPlot)
+        SolidBrush.Dispose()
 
         'ラベルの背景色
         SolidBrush = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.LabelColor))
 
         g.FillRectangle(SolidBrush, rcLabel)
         g.DrawRectangle(Pens.Black, rcLabel)
+        SolidBrush.Dispose()
 
         SolidBrush = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.FontColor))
         g.DrawString(strLabel, Georgianfont, SolidBrush, rcLabel.Left, rcLabel.Top)
 
         SolidBrush.Dispose()
+        Georgianfont.Dispose()
+        strFormat.Dispose()
+        g.Dispose()
 
     End Sub
 

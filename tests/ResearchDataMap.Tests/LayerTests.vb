@@ -18,7 +18,15 @@ Public Class LayerTests
                      If TypeOf f Is ResearchDataMap.frmLayer Then
                          f.BeginInvoke(answerLayer, f)
                      ElseIf TypeOf f Is ResearchDataMap.frmLayerDetail Then
-                         f.BeginInvoke(answerDetail, f)
+                         '詳細画面での例外も記録して閉じる（BeginInvoke の中の例外では画面が残る）
+                         f.BeginInvoke(Sub()
+                                           Try
+                                               answerDetail(f)
+                                           Catch ex As Exception
+                                               lstMsg.Add(ex.Message)
+                                               f.Close()
+                                           End Try
+                                       End Sub)
                      ElseIf typDialogForm.IsInstanceOfType(f) Then
                          Dim dlg As ColorDialog = typDialogForm.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
                          dlg.Color = clrs.Dequeue
@@ -59,6 +67,10 @@ Public Class LayerTests
                 CallPrivate(d.lblLabelColor, "OnClick", EventArgs.Empty)
                 d.cmbPlotSize.Text = "大"
                 d.OK_Button.PerformClick()                      '数値でないサイズは断る
+                d.cmbPlotSize.Text = "0"
+                d.cmbFontSize.Text = "0"
+                d.OK_Button.PerformClick()                      '0 のサイズも断る
+                d.cmbPlotSize.Text = "99999999999"              '整数に収まらない値は入力途中として扱う
                 d.cmbPlotSize.Text = "16"
                 d.cmbFontSize.Text = "12"
                 d.cmbFontName.SelectedIndex = d.cmbFontName.Items.Count - 1
@@ -70,7 +82,7 @@ Public Class LayerTests
                 d.cmbPersonal.Text = "住所"
                 d.OK_Button.PerformClick()
             End Sub, clrs)
-        Assert.Equal(New String() {"サイズは数値で指定してください" & vbCrLf}, lstMsg.ToArray)
+        Assert.Equal(New String() {"サイズは数値で指定してください" & vbCrLf, "サイズは正の値で指定してください" & vbCrLf}, lstMsg.ToArray)
         Assert.Equal("店舗,マンションデータ", sGrid)
         Dim dtLayer As DataTable = ResearchDataMap.mdlOledb.OledbGetDataTable(ResearchDataMap.mdlConst.cn, "SELECT [TableName], [ViewFlg], [LabelFlg] FROM [sysLayer] ORDER BY [Sort]")
         Assert.Equal("店舗,True,False,マンションデータ,False,True", String.Join(",", dtLayer.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray)))
