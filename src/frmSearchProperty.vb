@@ -215,6 +215,8 @@ Public Class frmSearchProperty
     Private Sub GetBetweenWhereString(ByRef sWhr() As String, ByVal sCtrl As String, ByVal sTbl As String, ByVal sFld As String)
         Dim s As String = ""
 
+        ' The boxes hold numbers (CheckInputForm), which go into the SQL as plain numbers, e.g.
+        ' "1,000" as 1000.
         If Me.Controls(sCtrl & "Bgn").Text = "" And Me.Controls(sCtrl & "End").Text = "" Then
             Exit Sub
         End If
@@ -223,13 +225,13 @@ Public Class frmSearchProperty
         ReDim Preserve sWhr(i)
 
         If Me.Controls(sCtrl & "Bgn").Text <> "" Then
-            s = "[" & sTbl & "].[" & sFld & "] >= " & Me.Controls(sCtrl & "Bgn").Text
+            s = "[" & sTbl & "].[" & sFld & "] >= " & Str(CDbl(Me.Controls(sCtrl & "Bgn").Text))
         End If
         If Me.Controls(sCtrl & "End").Text <> "" Then
             If s <> "" Then s &= " AND "
             ' The lower bound is inclusive and the upper bound is exclusive, so 10～20 matches
             ' values from 10 up to, but not including, 20.
-            s &= "[" & sTbl & "].[" & sFld & "] < " & Me.Controls(sCtrl & "End").Text
+            s &= "[" & sTbl & "].[" & sFld & "] < " & Str(CDbl(Me.Controls(sCtrl & "End").Text))
         End If
 
         sWhr(i) = "(" & s & ")"

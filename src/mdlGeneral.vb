@@ -32,6 +32,7 @@ Module mdlGeneral
     ''' </summary>
     Public Function Nzf(ByVal vVal As Object) As Double
         If IsNothing(vVal) OrElse IsDBNull(vVal) OrElse Trim(vVal) = "" Then Return 0
+        If IsNumeric(vVal) Then Return CDbl(vVal)  '桁区切りのある数値（1,000）も読む
         Return Val(vVal)
     End Function
 

@@ -67,6 +67,13 @@ Public Class SearchTests
         Assert.False(f.Visible)
         Assert.Equal(12, frm.dgvProperty.Rows.Count)
         Assert.Equal(Color.MediumOrchid.ToArgb, frm.lblPropertyList.BackColor.ToArgb)
+        '桁区切りの数値も数値として比べ、逆の範囲は入れ替える：総戸数 40 以上 1000 未満
+        frm.toolSearchProperty.PerformClick()
+        f = ResearchDataMap.mdlConst.gFormSearchProperty
+        f.txtFloorAllBgn.Text = "1,000" : f.txtFloorAllEnd.Text = "40"
+        OnDialog(AddressOf f.cmdSearch.PerformClick, Sub(d) d.DialogResult = DialogResult.OK)
+        WaitMap()
+        Assert.Equal(6, frm.dgvProperty.Rows.Count)
     End Sub
 
     <Fact>
