@@ -12,8 +12,8 @@ Public Class frmFilterUserData
         Public Index As Integer
         Public Field As String
         Public Item As String
-        Public nStart As Integer
-        Public nEnd As Integer
+        Public nStart As Double
+        Public nEnd As Double
         Public sStart As String
         Public sEnd As String
     End Structure
@@ -69,6 +69,9 @@ Public Class frmFilterUserData
                         If OledbGetFieldType(cn, msTable, mtypList(i).Field) = "System.String" Then
                             sChar = " LIKE "
                             sTmp = "*"
+                        Else
+                            sChar = " = "
+                            sTmp = ""
                         End If
                         sWrk(mtypList(i).Group) = sWrk(mtypList(i).Group) & mtypList(i).Field & sChar & OledbQuotedString(sTmp & mtypList(i).Item & sTmp, cn, msTable, mtypList(i).Field)
                     Case 1      '数値
@@ -264,8 +267,8 @@ Public Class frmFilterUserData
         Dim sEnd As String = ""
         Dim sMsg As String = ""
 
-        Dim nBgn As Integer
-        Dim nEnd As Integer
+        Dim nBgn As Double
+        Dim nEnd As Double
         Dim nn As Integer
 
         Dim sOldFld As String
@@ -318,13 +321,12 @@ Public Class frmFilterUserData
                 End If
 
                 If sBgn <> "" Then
-                    ' CInt rounds decimal input to a whole number. IsNumeric accepts values
-                    ' outside the Integer range, and those throw here.
-                    nBgn = CInt(sBgn)
+                    ' Decimals and large values are kept as they are, so no boundary row is lost.
+                    nBgn = CDbl(sBgn)
                 End If
 
                 If sEnd <> "" Then
-                    nEnd = CInt(sEnd)
+                    nEnd = CDbl(sEnd)
                 End If
                 ' Puts the bounds in ascending order so that a reversed range still matches rows.
                 SwapValue(True, sBgn, sEnd, nBgn, nEnd)
@@ -364,7 +366,7 @@ Public Class frmFilterUserData
             Case Else
         End Select
 
-        If GetSameFilterIndex(nn, sFld, sItm, nBgn, nEnd) <> 0 Then
+        If GetSameFilterIndex(i, cmb.Text, sItm, nBgn, nEnd, sBgn, sEnd) <> 0 Then
             Exit Sub
         End If
 
@@ -422,11 +424,11 @@ Public Class frmFilterUserData
 
     End Function
 
-    Private Sub SwapValue(ByVal bln As Boolean, ByRef sBgn As String, ByRef sEnd As String, Optional ByRef nBgn As Integer = 0, Optional ByRef nEnd As Integer = 0)
+    Private Sub SwapValue(ByVal bln As Boolean, ByRef sBgn As String, ByRef sEnd As String, Optional ByRef nBgn As Double = 0, Optional ByRef nEnd As Double = 0)
         Dim sWrk As String
         Dim bSwap As Boolean
 
-        Dim nWrk As Integer
+        Dim nWrk As Double
         sWrk = sBgn
         nWrk = nBgn
         If sBgn <> "" And sEnd <> "" Then
@@ -477,11 +479,11 @@ Public Class frmFilterUserData
     ''' <summary>
     ''' Returns the first matching slot, or 0 when none matches.
     ''' </summary>
-    Private Function GetSameFilterIndex(ByVal nGrp As Integer, ByVal sFld As String, ByVal sItm As String, ByVal nBgn As Integer, ByVal nEnd As Integer) As Integer
+    Private Function GetSameFilterIndex(ByVal nGrp As Integer, ByVal sFld As String, ByVal sItm As String, ByVal nBgn As Double, ByVal nEnd As Double, ByVal sBgn As String, ByVal sEnd As String) As Integer
         Dim i As Integer
 
         For i = 0 To mtypList.Length - 1
-            If mtypList(i).Group = nGrp And mtypList(i).Field = sFld And mtypList(i).Item = sItm And mtypList(i).nStart = nBgn And mtypList(i).nEnd = nEnd Then
+            If mtypList(i).Group = nGrp And mtypList(i).Field = sFld And mtypList(i).Item = sItm And mtypList(i).nStart = nBgn And mtypList(i).nEnd = nEnd And mtypList(i).sStart = sBgn And mtypList(i).sEnd = sEnd Then
                 Return i
             End If
         Next
@@ -527,7 +529,8 @@ Public Class frmFilterUserData
         sOldFld = OledbGetFieldType(cn, msTable, cmb.Text)
 
         Select Case sOldFld
-            Case "System.Char", "System.String"
+            ' AddFilterList handles these types as text, so they take the item box too.
+            Case "System.Char", "System.String", "System.Boolean", "System.Byte", "System.SByte"
                 bln = True
             Case Else
         End Select
@@ -552,6 +555,7 @@ Public Class frmFilterUserData
 
         pnl = Me.Controls("pnlFilter" & mnPanel)
         Me.Controls.Remove(pnl)
+        pnl.Dispose()
         ' Walk downward so removals do not shift unvisited entries, and stop at 1 to keep the
         ' placeholder.
         For i = mtypList.Length - 1 To 1 Step -1
@@ -574,6 +578,7 @@ Public Class frmFilterUserData
             For i As Integer = mnPanel To 1 Step -1
                 pnl = Me.Controls("pnlFilter" & i)
                 Me.Controls.Remove(pnl)
+                pnl.Dispose()
             Next
         End If
 

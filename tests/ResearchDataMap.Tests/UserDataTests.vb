@@ -91,9 +91,9 @@ Public Class UserDataTests
         OpenFilter()
         Dim lstMsg As List(Of String) = addCondition("面積", "abc", "")
         lstMsg.AddRange(addCondition("開業日", "", "2020/13/45"))
-        lstMsg.AddRange(addCondition("面積", "100", "50"))        '逆順の範囲は入れ替える
+        lstMsg.AddRange(addCondition("面積", "80.5", "50"))       '逆順の範囲は入れ替える（小数はそのまま）
         Assert.Equal(New String() {"数値で入力してください", "日付で入力してください"}, lstMsg.ToArray)
-        Assert.Equal("面積:50～100", fFilter.lstFilter0.Items(0).ToString)
+        Assert.Equal("面積:50～80.5", fFilter.lstFilter0.Items(0).ToString)
         fFilter.OK_Button.PerformClick()
         Assert.Equal("2,4|2,4", ShownIDs)
         Assert.Equal(Color.MediumOrchid.ToArgb, frm.lblUserData.BackColor.ToArgb)
@@ -106,6 +106,25 @@ Public Class UserDataTests
         Assert.Equal("店舗(5 件)", frm.lblUserData.Text)
         Assert.Equal("1,2,3,4,5|1,2,3,4,5", ShownIDs)
         Assert.Equal(Color.MediumBlue.ToArgb, frm.lblUserData.BackColor.ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub FilterTakesTheItemOfABooleanField()
+        Assert.Empty(Import(MakeFile("店舗.csv"), Sub(f) f.cmdImport.PerformClick()))
+        Dim cnUser As Object = Activator.CreateInstance(ResearchDataMap.mdlConst.cn.GetType)
+        ResearchDataMap.mdlOledb.OpenConnection(cnUser, ResearchDataMap.mdlConst.gstrUserPath)
+        Assert.True(ResearchDataMap.mdlOledb.OledbCommandExecute(cnUser, "ALTER TABLE [店舗] ADD COLUMN [営業] BOOLEAN"))
+        Assert.True(ResearchDataMap.mdlOledb.OledbCommandExecute(cnUser, "UPDATE [店舗] SET [営業] = ([ID] <> 2)"))
+        cnUser.Close()
+        frm.toolUserTable.SelectedIndex = 0
+        frm.toolFilterUserData.PerformClick()
+        fFilter = ResearchDataMap.mdlConst.gFormFilterUserData
+        fFilter.cmbField0.Text = "営業"
+        Assert.True(fFilter.txtItem0.Visible)                   '真偽の列は項目の欄で指定する
+        fFilter.txtItem0.Text = "False"
+        Assert.Empty(Messages(AddressOf fFilter.cmdAdd0.PerformClick))
+        fFilter.OK_Button.PerformClick()
+        Assert.Equal("2|2", ShownIDs)
     End Sub
 
 End Class
