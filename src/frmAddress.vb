@@ -75,9 +75,9 @@ Public Class frmAddress
     'アクティベート時の処理
     '***************************************************************
     Private Sub frmAddress_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
-        ' A selected search result has already loaded a line and station. Reloading the rail combo
-        ' here would clear that choice.
-        If lstSearchStation.SelectedIndex < 0 Then
+        ' Rail lines are reloaded only when the region has changed. A selected search result has
+        ' already loaded a line and station, and reloading the rail combo here would clear that choice.
+        If mblnComboLoad And lstSearchStation.SelectedIndex < 0 Then
             SetRailCombo()
         End If
 
@@ -238,6 +238,7 @@ Public Class frmAddress
         cmbRail.Items.Clear()
         lstStation.Items.Clear()
         ReDim mtypStation(0)
+        mblnComboLoad = False   '読込済み
 
 
         '沿線名取得用JSON文字列(地区名指定)

@@ -94,6 +94,8 @@ Public Class SearchTests
         f.tacAddress.SelectedIndex = 1
         f.cmbRail.SelectedIndex = f.cmbRail.FindStringExact("東急東横線")
         f.lstStation.SelectedIndex = f.lstStation.FindStringExact("中目黒")
+        CallPrivate(f, "OnActivated", EventArgs.Empty)      '地区が同じなら再表示で選択は消えない
+        Assert.Equal("中目黒", f.lstStation.Text)
         f.cmdMove.PerformClick()
         WaitMap()
         Assert.Equal(New ResearchDataMap.LatLng(35.644, 139.6987), GetPrivate(frm, "mCenterLL"))
