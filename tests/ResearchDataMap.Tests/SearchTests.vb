@@ -67,6 +67,13 @@ Public Class SearchTests
         Assert.False(f.Visible)
         Assert.Equal(12, frm.dgvProperty.Rows.Count)
         Assert.Equal(Color.MediumOrchid.ToArgb, frm.lblPropertyList.BackColor.ToArgb)
+        '桁区切りの数値も数値として比べ、逆の範囲は入れ替える：総戸数 40 以上 1000 未満
+        frm.toolSearchProperty.PerformClick()
+        f = ResearchDataMap.mdlConst.gFormSearchProperty
+        f.txtFloorAllBgn.Text = "1,000" : f.txtFloorAllEnd.Text = "40"
+        OnDialog(AddressOf f.cmdSearch.PerformClick, Sub(d) d.DialogResult = DialogResult.OK)
+        WaitMap()
+        Assert.Equal(6, frm.dgvProperty.Rows.Count)
     End Sub
 
     <Fact>
@@ -87,6 +94,8 @@ Public Class SearchTests
         f.tacAddress.SelectedIndex = 1
         f.cmbRail.SelectedIndex = f.cmbRail.FindStringExact("東急東横線")
         f.lstStation.SelectedIndex = f.lstStation.FindStringExact("中目黒")
+        CallPrivate(f, "OnActivated", EventArgs.Empty)      '地区が同じなら再表示で選択は消えない
+        Assert.Equal("中目黒", f.lstStation.Text)
         f.cmdMove.PerformClick()
         WaitMap()
         Assert.Equal(New ResearchDataMap.LatLng(35.644, 139.6987), GetPrivate(frm, "mCenterLL"))
