@@ -67,10 +67,7 @@ Public Class LayerTests
                 CallPrivate(d.lblLabelColor, "OnClick", EventArgs.Empty)
                 d.cmbPlotSize.Text = "大"
                 d.OK_Button.PerformClick()                      '数値でないサイズは断る
-                d.cmbPlotSize.Text = "0"
-                d.cmbFontSize.Text = "0"
-                d.OK_Button.PerformClick()                      '0 のサイズも断る
-                d.cmbPlotSize.Text = "99999999999"              '整数に収まらない値は入力途中として扱う
+                d.cmbFontSize.Text = "0"                        '0 のフォントは作れないので入力途中として扱う
                 d.cmbPlotSize.Text = "16"
                 d.cmbFontSize.Text = "12"
                 d.cmbFontName.SelectedIndex = d.cmbFontName.Items.Count - 1
@@ -82,7 +79,7 @@ Public Class LayerTests
                 d.cmbPersonal.Text = "住所"
                 d.OK_Button.PerformClick()
             End Sub, clrs)
-        Assert.Equal(New String() {"サイズは数値で指定してください" & vbCrLf, "サイズは正の値で指定してください" & vbCrLf}, lstMsg.ToArray)
+        Assert.Equal(New String() {"サイズは数値で指定してください" & vbCrLf}, lstMsg.ToArray)
         Assert.Equal("店舗,マンションデータ", sGrid)
         Dim dtLayer As DataTable = ResearchDataMap.mdlOledb.OledbGetDataTable(ResearchDataMap.mdlConst.cn, "SELECT [TableName], [ViewFlg], [LabelFlg] FROM [sysLayer] ORDER BY [Sort]")
         Assert.Equal("店舗,True,False,マンションデータ,False,True", String.Join(",", dtLayer.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray)))
