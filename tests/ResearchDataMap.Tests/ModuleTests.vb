@@ -35,6 +35,8 @@ Public Class ModuleTests
         dlg.Show(frm)
         dlg.Dispose()
         dlg.Dispose()
+        '画面のスレッドの終了を待つ（画面の後始末とテストの後始末を重ねない）
+        CType(GetPrivate(dlg, "mThread"), Threading.Thread).Join()
     End Sub
 
     <Fact>

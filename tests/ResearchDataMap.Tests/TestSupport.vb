@@ -53,8 +53,15 @@ Public MustInherit Class MainFormTest
     Protected frm As ResearchDataMap.frmMain
     Protected ReadOnly sDir As String = Path.GetDirectoryName(GetType(ResearchDataMap.frmMain).Assembly.Location)
 
+    '応答されずに残ったモーダル画面（想定外のメッセージ、BeginInvoke の中の例外）を閉じて記録する監視
+    Private ReadOnly mtmrWatch As New Windows.Forms.Timer With {.Interval = 1000}
+    Private ReadOnly mdicShown As New Dictionary(Of Form, Date)
+    Private ReadOnly mlstStray As New List(Of String)
+
     Protected Sub New()
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        AddHandler mtmrWatch.Tick, AddressOf CloseStrayDialog
+        mtmrWatch.Start()
 
         'サンプルデータベースを初期状態に戻す
         For Each sFile As String In Directory.GetFiles(Path.Combine(sDir, "Sample"), "*.mdb")
@@ -67,12 +74,26 @@ Public MustInherit Class MainFormTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        mtmrWatch.Dispose()
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
             f.Close()
             f.Dispose()
         Next
         ResearchDataMap.mdlConst.gFormSearchProperty = Nothing
         ResearchDataMap.mdlConst.gFormFilterUserData = Nothing
+        Assert.Empty(mlstStray)
+    End Sub
+
+    '１分を超えて開いているモーダル画面は閉じる（テストが終わらずに止まるのを防ぎ、失敗として報告する）
+    Private Sub CloseStrayDialog(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            If Not (f.Visible AndAlso f.Modal) Then Continue For
+            If Not mdicShown.ContainsKey(f) Then mdicShown(f) = Now
+            If Now - mdicShown(f) > TimeSpan.FromMinutes(1) Then
+                mlstStray.Add("閉じられなかった画面：" & f.Text & " " & MessageText(f))
+                f.Close()
+            End If
+        Next
     End Sub
 
     '地図の読込終了まで待つ（地図を描き直したテストは終了前に呼ぶ：読込中に終わると xunit が完了を待ち続ける）
