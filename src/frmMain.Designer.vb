@@ -36,7 +36,7 @@ Partial Class frmMain
         Me.PrintSetupToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.tolStrip = New System.Windows.Forms.ToolStrip()
+        Me.ToolStrip = New System.Windows.Forms.ToolStrip()
         Me.toolSelect = New System.Windows.Forms.ToolStripButton()
         Me.toolMove = New System.Windows.Forms.ToolStripButton()
         Me.toolInfo = New System.Windows.Forms.ToolStripButton()
@@ -89,7 +89,7 @@ Partial Class frmMain
         Me.dgvTerm = New System.Windows.Forms.DataGridView()
         Me.cmsMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.cmiReDraw = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
         Me.cmiSave = New System.Windows.Forms.ToolStripMenuItem()
         Me.prnDocument = New System.Drawing.Printing.PrintDocument()
         Me.prnDialog = New System.Windows.Forms.PrintDialog()
@@ -97,7 +97,7 @@ Partial Class frmMain
         Me.ToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.bgWorker = New System.ComponentModel.BackgroundWorker()
         Me.MenuStrip.SuspendLayout()
-        Me.tolStrip.SuspendLayout()
+        Me.ToolStrip.SuspendLayout()
         Me.StatusStrip.SuspendLayout()
         Me.cmsMenu.SuspendLayout()
         CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -177,13 +177,13 @@ Partial Class frmMain
         Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
         Me.ExitToolStripMenuItem.Text = "終了(&X)"
         '
-        'tolStrip
+        'ToolStrip
         '
-        Me.tolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolSelect, Me.toolMove, Me.toolInfo, Me.ToolStripSeparator1, Me.toolZoomUp, Me.toolZoomDown, Me.toolMapType, Me.ToolStripSeparator2, Me.toolMarker, Me.toolLabel, Me.toolScale, Me.ToolStripSeparator9, Me.toolCircle, Me.toolRect, Me.toolPolygon, Me.toolMeasure, Me.toolReset, Me.ToolStripSeparator6, Me.toolSearchProperty, Me.toolAddress, Me.toolSearchMap, Me.toolRouteSearch, Me.toolLayer, Me.toolUserTable, Me.toolFilterUserData, Me.toolImport, Me.toolExcel, Me.ToolStripSeparator7, Me.toolPrint, Me.toolSaveGraphics})
-        Me.tolStrip.Location = New System.Drawing.Point(0, 24)
-        Me.tolStrip.Name = "tolStrip"
-        Me.tolStrip.Size = New System.Drawing.Size(1280, 25)
-        Me.tolStrip.TabIndex = 1
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolSelect, Me.toolMove, Me.toolInfo, Me.ToolStripSeparator1, Me.toolZoomUp, Me.toolZoomDown, Me.toolMapType, Me.ToolStripSeparator2, Me.toolMarker, Me.toolLabel, Me.toolScale, Me.ToolStripSeparator9, Me.toolCircle, Me.toolRect, Me.toolPolygon, Me.toolMeasure, Me.toolReset, Me.ToolStripSeparator6, Me.toolSearchProperty, Me.toolAddress, Me.toolSearchMap, Me.toolRouteSearch, Me.toolLayer, Me.toolUserTable, Me.toolFilterUserData, Me.toolImport, Me.toolExcel, Me.ToolStripSeparator7, Me.toolPrint, Me.toolSaveGraphics})
+        Me.ToolStrip.Location = New System.Drawing.Point(0, 24)
+        Me.ToolStrip.Name = "ToolStrip"
+        Me.ToolStrip.Size = New System.Drawing.Size(1280, 25)
+        Me.ToolStrip.TabIndex = 1
         '
         'toolSelect
         '
@@ -595,7 +595,7 @@ Partial Class frmMain
         '
         'cmsMenu
         '
-        Me.cmsMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmiReDraw, Me.ToolStripMenuItem, Me.cmiSave})
+        Me.cmsMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmiReDraw, Me.ToolStripSeparator8, Me.cmiSave})
         Me.cmsMenu.Name = "cmsMenu"
         Me.cmsMenu.Size = New System.Drawing.Size(150, 54)
         '
@@ -636,7 +636,7 @@ Partial Class frmMain
         Me.ClientSize = New System.Drawing.Size(1280, 800)
         Me.Controls.Add(Me.SplitContainer1)
         Me.Controls.Add(Me.StatusStrip)
-        Me.Controls.Add(Me.tolStrip)
+        Me.Controls.Add(Me.ToolStrip)
         Me.Controls.Add(Me.MenuStrip)
         Me.MainMenuStrip = Me.MenuStrip
         Me.Name = "frmMain"
@@ -664,8 +664,8 @@ Partial Class frmMain
         Me.SplitContainer3.ResumeLayout(False)
         Me.MenuStrip.ResumeLayout(False)
         Me.MenuStrip.PerformLayout()
-        Me.tolStrip.ResumeLayout(False)
-        Me.tolStrip.PerformLayout()
+        Me.ToolStrip.ResumeLayout(False)
+        Me.ToolStrip.PerformLayout()
         Me.StatusStrip.ResumeLayout(False)
         Me.StatusStrip.PerformLayout()
         Me.cmsMenu.ResumeLayout(False)
@@ -707,7 +707,7 @@ Partial Class frmMain
     Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents toolZoomDown As System.Windows.Forms.ToolStripButton
     Private WithEvents toolSelect As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
     Private WithEvents toolMove As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
@@ -725,7 +725,7 @@ Partial Class frmMain
     Friend WithEvents bgWorker As System.ComponentModel.BackgroundWorker
     Friend WithEvents cmsMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents cmiReDraw As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmiSave As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents toolMeasure As System.Windows.Forms.ToolStripButton
     Friend WithEvents dgvProperty As System.Windows.Forms.DataGridView

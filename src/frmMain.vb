@@ -55,7 +55,7 @@ Partial Public Class frmMain
         Dim rctL As Rectangle
         Dim sTxt As String
         Dim sizF As New SizeF
-        Dim lllT As LatLng
+        Dim lltT As LatLng
         Dim fntT As Font
         Dim sfmt As New StringFormat
         Dim g As Graphics
@@ -94,10 +94,10 @@ Partial Public Class frmMain
             g = Graphics.FromImage(pic.Image)
 
             'データのマップ座標値（ピクセル）を取得
-            lllT = New LatLng(row(tUser.FieldLatitude), row(tUser.FieldLongitude))          'フィールドに定義された緯度経度情報を取得
+            lltT = New LatLng(row(tUser.FieldLatitude), row(tUser.FieldLongitude))          'フィールドに定義された緯度経度情報を取得
             ' Rows outside the picture are dropped, except apartment rows while a figure exists.
             ' And binds tighter than Or, so those apartment rows are kept wherever they fall.
-            pntT = GetLatLngToPoint(pic, lllT)
+            pntT = GetLatLngToPoint(pic, lltT)
 
             'PictureBoxの描画範囲内データのみ調査対象
             If (pntT.X >= pic.Left And pntT.X <= (pic.Left + pic.Width)) And (pntT.Y >= pic.Top And pntT.Y <= (pic.Top + pic.Height)) _
@@ -119,7 +119,7 @@ Partial Public Class frmMain
                 ' PlotSize / 2 is a Double and is rounded to Integer, so the plot is centred
                 ' within one pixel. Size 7 at (100,50) gives rectangle (96,46,7,7).
                 mRctPnt(j).rct = rctT                                                           'デフォルトデータのマップ座標値（ピクセル）
-                mRctPnt(j).latlng = lllT                                                        'デフォルトデータの緯度経度情報
+                mRctPnt(j).latlng = lltT                                                        'デフォルトデータの緯度経度情報
                 mRctPnt(j).table = stbl
                 mRctPnt(j).Color = tUser.PlotColor
                 mRctPnt(j).Size = tUser.PlotSize
@@ -135,11 +135,11 @@ Partial Public Class frmMain
                 fntT.Dispose()
 
                 'ラベルの緯度経度座標（ピクセル）
-                lllT = New LatLng(row.Item("LabelLatitude"), row.Item("LabelLongitude"))        'フィールドに定義された緯度経度情報を取得
+                lltT = New LatLng(row.Item("LabelLatitude"), row.Item("LabelLongitude"))        'フィールドに定義された緯度経度情報を取得
                 ' Every table drawn here needs LabelLatitude and LabelLongitude columns; the
                 ' fallback query in CheckContainsShape aliases them. The label box starts 5 px
                 ' right of and below the label point.
-                pntL = GetLatLngToPoint(pic, lllT)
+                pntL = GetLatLngToPoint(pic, lltT)
 
                 'ラベル文字列の描画範囲（ピクセル）
                 rctL = New Rectangle(pntL.X + 5, pntL.Y + 5, sizF.Width, sizF.Height)
@@ -147,7 +147,7 @@ Partial Public Class frmMain
                 mRctLbl(j).num = j
                 mRctLbl(j).id = row(tUser.FieldID)
                 mRctLbl(j).rct = rctL
-                mRctLbl(j).latlng = lllT
+                mRctLbl(j).latlng = lltT
                 mRctLbl(j).table = stbl
                 mRctLbl(j).Color = tUser.LabelColor
                 mRctLbl(j).Size = tUser.FontSize
@@ -174,15 +174,15 @@ Partial Public Class frmMain
     ''' <param name="fld">プロットラベル名に対応するフィールド名（複数はカンマ(,)区切り）</param>
     Private Function GetLabelString(ByVal row As DataRow, ByVal fld As String) As String
 
-        Dim sPlow() As String
+        Dim sFld() As String
 
         GetLabelString = ""                                                     'プロットラベル名
 
         ' Field names are split on commas and trimmed, so "Name, Price" reads fields Name and
         ' Price and joins their values with a line break.
-        sPlow = Split(fld, ",")
+        sFld = Split(fld, ",")
 
-        For Each v In sPlow
+        For Each v In sFld
             If GetLabelString <> "" Then GetLabelString &= vbCrLf               '項目複数の場合は改行文字で区切り
             GetLabelString &= row.Item(Trim(v))                                 'フィールドデータを取得しプロットラベル名に設定
         Next v
@@ -245,22 +245,17 @@ Partial Public Class frmMain
 
     Private Sub DrawMoveBox(ByVal p As Point)
 
-        Dim g As Graphics
         Dim pntT As Point
         Dim rctT As Rectangle
 
-        g = Graphics.FromImage(picMap.Image)
-
         pntT = p                               'アクティブプロットの左上座標を表示座標に変換
-        pntT.Y = pntT.Y + tolStrip.Height + MenuStrip.Height + mrctMov.rct.Height   '左上座標を左下座標にする
+        pntT.Y = pntT.Y + ToolStrip.Height + MenuStrip.Height + mrctMov.rct.Height   '左上座標を左下座標にする
         rctT = mrctMov.rct
         rctT.Location = pntT
         ControlPaint.DrawReversibleFrame(rctT, Color.Transparent, FrameStyle.Thick) '移動枠の下地塗り
         ' mrctMov keeps the unshifted position p; the menu and toolbar offset is added only to the
         ' drawn frame.
         mrctMov.rct.Location = p
-
-        g.Dispose()
 
         picMap.Refresh()
 
@@ -275,7 +270,7 @@ Partial Public Class frmMain
         AdjustCursorLocation = p
         ' Converts form coordinates to map coordinates. With a 25 px toolbar and a 24 px menu, Y
         ' 100 becomes 51.
-        AdjustCursorLocation.Y = p.Y - tolStrip.Height - MenuStrip.Height               'メニューの縦幅分座標をずらす
+        AdjustCursorLocation.Y = p.Y - ToolStrip.Height - MenuStrip.Height               'メニューの縦幅分座標をずらす
 
     End Function
 
@@ -384,7 +379,6 @@ Partial Public Class frmMain
         Dim pen As Pen
         Dim brs As SolidBrush
         Dim g As Graphics
-        Dim matTrans As New Drawing2D.Matrix
 
         pen = New Pen(Color.Red, 3)
         brs = New SolidBrush(Color.FromArgb(128, Color.Red))
@@ -604,7 +598,7 @@ Partial Public Class frmMain
         mpntCoord(mrctMov.num).Y = pntT.Y
 
         '移動点の矩形取得
-        mrctMov.rct.Location = New Point(p.X, p.Y + tolStrip.Height)           'mpntCoordに対してメニューを下にした座標にずれているのでtolStripの幅だけずらす
+        mrctMov.rct.Location = New Point(p.X, p.Y + ToolStrip.Height)           'mpntCoordに対してメニューを下にした座標にずれているのでToolStripの幅だけずらす
         ' mrctMov.num indexes mpntCoord and mrctMeasure alike, so both arrays must hold the same
         ' number of entries.
         mrctMeasure(mrctMov.num).rct.Location = New Point(pntT.X - 5, pntT.Y - 5)    '矩形を計測点の中央に
@@ -721,11 +715,11 @@ Partial Public Class frmMain
     ''' <param name="nDist">設定済距離</param>
     Private Sub ViewScale(Optional ByVal nDist As Integer = 0)
 
-        Dim nMeter As Integer
+        Dim nDigit As Integer
         Dim nBase As Integer
         Dim nMap As Integer
-        Dim sString As String
-        Dim nPx As Integer
+        Dim sTxt As String
+        Dim nMeter As Integer
         Dim fnt As New Font("MS UI Gothic", 8)
         Dim sfmt As New StringFormat
         Dim sizf As New SizeF
@@ -746,26 +740,26 @@ Partial Public Class frmMain
         '横100ピクセル分の地理座標（経度）の長さを求める
         llt1 = GetPointToLatLng(picMap, New Point(nLeft, nMap))
         llt2 = GetPointToLatLng(picMap, New Point(nLeft + 100, nMap))
-        ' nPx is the ground distance in metres covered by 100 horizontal pixels, measured at the
+        ' nMeter is the ground distance in metres covered by 100 horizontal pixels, measured at the
         ' scale box's top-left corner.
-        nPx = CalcDistance(llt1, llt2)
+        nMeter = CalcDistance(llt1, llt2)
 
-        ' With no preset distance, the bar distance is rounded down to the leading digit of nPx.
-        ' For 347 m, nMeter is 2, the leading digit is 3 and nBase is 300. The bar is then nBase *
-        ' 100 / nPx pixels wide, here 300 * 100 / 347, about 86 px.
+        ' With no preset distance, the bar distance is rounded down to the leading digit of nMeter.
+        ' For 347 m, nDigit is 2, the leading digit is 3 and nBase is 300. The bar is then nBase *
+        ' 100 / nMeter pixels wide, here 300 * 100 / 347, about 86 px.
         If nDist = 0 Then
             '距離の桁数を求める
-            nMeter = Len(CStr(nPx)) - 1
+            nDigit = Len(CStr(nMeter)) - 1
 
             '最小目盛の桁数に対して刻みの良い数字を求める
-            nBase = CStr(nPx).Substring(0, 1)                                           '最上位の数を取得
-            nBase = nBase * (10 ^ nMeter)                                               '刻み設定
+            nBase = CStr(nMeter).Substring(0, 1)                                           '最上位の数を取得
+            nBase = nBase * (10 ^ nDigit)                                               '刻み設定
         Else
             nBase = nDist
         End If
 
         'ピクセル変換
-        nMap = nBase * 100 / nPx
+        nMap = nBase * 100 / nMeter
 
         ' The picture is a few pixels larger than the drawn frame so the frame's right and bottom
         ' border lines are not clipped.
@@ -779,13 +773,13 @@ Partial Public Class frmMain
         ' Kilometres are shown only above 1000 and without decimals, so 1000 reads "1,000 m" and
         ' 2000 reads "2 km".
         If nBase > 1000 Then
-            sString = Format(nBase / 1000, "#,##0") & " km"
+            sTxt = Format(nBase / 1000, "#,##0") & " km"
         Else
-            sString = Format(nBase, "#,##0") & " m"
+            sTxt = Format(nBase, "#,##0") & " m"
         End If
 
-        sizf = gra.MeasureString(sString, fnt, 1000, sfmt)              '寸法文字列の寸法
-        gra.DrawString(sString, fnt, Brushes.Black, CInt((nMap + 10) / 2 - sizf.Width / 2), 20)
+        sizf = gra.MeasureString(sTxt, fnt, 1000, sfmt)              '寸法文字列の寸法
+        gra.DrawString(sTxt, fnt, Brushes.Black, CInt((nMap + 10) / 2 - sizf.Width / 2), 20)
 
         gra.Dispose()
 
@@ -815,7 +809,7 @@ Partial Public Class frmMain
     ''' <param name="Scale">拡大ずみマウススクロール回数</param>
     Private Sub CheckContainsShape(Optional ByVal offsetX As Integer = 0, Optional ByVal offsetY As Integer = 0, Optional ByVal Scale As Single = 0, Optional ByVal bAdd As Boolean = False)
 
-        Dim na As Boolean
+        Dim bExists As Boolean
         Dim i As Integer
         Dim matTrans As Drawing2D.Matrix
         Dim sWhere As String
@@ -892,7 +886,7 @@ Partial Public Class frmMain
                     If sExists <> "" Then sExists = sExists & ", "
                     ' Doubling single quotes keeps an ID from ending the SQL string literal.
                     sExists = sExists & "'" & Replace(mRctPnt(i).id, "'", "''") & "'"
-                    na = True
+                    bExists = True
                 End If
             Next
         Else
@@ -901,7 +895,7 @@ Partial Public Class frmMain
                 If (mRctPnt(i).visible And mRctPnt(i).table = "マンションデータ") Then
                     If sExists <> "" Then sExists = sExists & ", "
                     sExists = sExists & "'" & Replace(mRctPnt(i).id, "'", "''") & "'"
-                    na = True
+                    bExists = True
                 End If
             Next
 
@@ -909,7 +903,7 @@ Partial Public Class frmMain
 
         ' Without a match, the property view gets an apartment query with the same columns and
         ' label aliases, filtered on an empty ID instead of on selected records.
-        If na Then
+        If bExists Then
             sWhere = "WHERE [マンションデータ].[ID] IN (" & sExists & ")"
             sProperty = GetSQLStringProperty(sWhere)
             SetPropertyDataSource(sProperty)
@@ -1059,7 +1053,7 @@ Partial Public Class frmMain
     Private Sub DrawMap(ByVal blnLast As Boolean)
 
         Dim state As New typState
-        Dim lllT As LatLng
+        Dim lltT As LatLng
         Dim nX1, nX2, nY1, nY2, nX, nY As Integer
         Dim rctView As Rectangle
         Dim typRct As typMapRect
@@ -1089,10 +1083,10 @@ Partial Public Class frmMain
         g.Dispose()
 
         '表示範囲の緯度経度（GetPointToLatLngのYは下端から上向き）
-        lllT = GetPointToLatLng(picMap, New Point(0, 0))
-        state.rect.Lat1 = lllT.Lat : state.rect.Lng1 = lllT.Lng
-        lllT = GetPointToLatLng(picMap, New Point(picMap.Width, picMap.Height))
-        state.rect.Lat2 = lllT.Lat : state.rect.Lng2 = lllT.Lng
+        lltT = GetPointToLatLng(picMap, New Point(0, 0))
+        state.rect.Lat1 = lltT.Lat : state.rect.Lng1 = lltT.Lng
+        lltT = GetPointToLatLng(picMap, New Point(picMap.Width, picMap.Height))
+        state.rect.Lat2 = lltT.Lat : state.rect.Lng2 = lltT.Lng
 
         '表示範囲のタイル番号（丸め誤差分を前後に１つ広げる）
         nX1 = prjGetLngToX(state.rect.Lng1, mnZoom) - 1
@@ -1335,7 +1329,7 @@ Partial Public Class frmMain
         If mblnLblDrag Then
             DrawMoveBox(New Point(e.X - mpntOffset.X, e.Y - mpntOffset.Y))
         ElseIf mblnMeasureDrag Then
-            MoveMeasurePoint(New Point(e.X, e.Y + tolStrip.Height + MenuStrip.Height))
+            MoveMeasurePoint(New Point(e.X, e.Y + ToolStrip.Height + MenuStrip.Height))
         ElseIf mblnShpDrag Then
             If mDrawFigure = enmDrawMode.Circle Then
                 DrawRubberBandtmpCircle(e.Location)
