@@ -126,8 +126,6 @@ Partial Public Class frmMain
         GetMapGraphics = New Bitmap(scrRect.Width, scrRect.Height, Imaging.PixelFormat.Format32bppArgb)
 
         Dim g As Graphics = Graphics.FromImage(GetMapGraphics)
-        g.Dispose()
-        g = Graphics.FromImage(GetMapGraphics)
         ' Copies screen pixels, so the map must be on screen and not covered by another window
         ' when this runs.
         g.CopyFromScreen(scrRect.X, scrRect.Y, 0, 0, scrRect.Size, CopyPixelOperation.SourceCopy)
@@ -323,9 +321,9 @@ Partial Public Class frmMain
         Dim sWhere As String = ""
 
         Dim objExcel As Object = Nothing
+        Dim objBooks As Object = Nothing
         Dim objBook As Object = Nothing
         Dim objSheets As Object = Nothing
-        Dim objSheet As Object = Nothing
 
         Dim i As Integer
 
@@ -345,7 +343,7 @@ Partial Public Class frmMain
         If Filename = "" Then Exit Sub
 
         'Excel ファイル作成
-        GetExcelObject(objExcel, objBook, objSheets, objSheet, 2)
+        GetExcelObject(objExcel, objBooks, objBook, objSheets, 2)
 
         '出力対象の物件ID一覧を作成
         For i = 0 To mdtProperty.Rows.Count - 1
@@ -354,17 +352,17 @@ Partial Public Class frmMain
         Next i
 
         ' レコードセットからExcel出力
-        OutputExcelPropertyList(objSheet, sWhere, Rslt)
+        OutputExcelPropertyList(objSheets, sWhere, Rslt)
         ' レコードセットからExcel出力
-        If Rslt = DialogResult.OK Then OutputExcelTermList(objSheet, sWhere)
+        If Rslt = DialogResult.OK Then OutputExcelTermList(objSheets, sWhere)
 
         ''Excel ファイル保存
-        SaveExcelObject(objExcel, objSheets, objSheet, Filename)
+        SaveExcelObject(objExcel, objBook, objSheets, Filename)
 
         ''オブジェクト廃棄
-        Runtime.InteropServices.Marshal.ReleaseComObject(objSheet)
         Runtime.InteropServices.Marshal.ReleaseComObject(objSheets)
         Runtime.InteropServices.Marshal.ReleaseComObject(objBook)
+        Runtime.InteropServices.Marshal.ReleaseComObject(objBooks)
         Runtime.InteropServices.Marshal.ReleaseComObject(objExcel)
 
     End Sub
@@ -377,9 +375,9 @@ Partial Public Class frmMain
         state.ID = sID
         ' The state structure carries the sheet and the ID list to the worker through e.Argument.
         ' Rslt receives whatever the progress dialog returns.
-        Dim frmProgress As frmProgressDialog = New frmProgressDialog("物件情報出力", AddressOf DoWorkOutputExcelPropertyList, state)
-        Rslt = frmProgress.ShowDialog(Me)
-        frmProgress.Dispose()
+        Dim frmDialog As frmProgressDialog = New frmProgressDialog("物件情報出力", AddressOf DoWorkOutputExcelPropertyList, state)
+        Rslt = frmDialog.ShowDialog(Me)
+        frmDialog.Dispose()
     End Sub
 
     Private Sub DoWorkOutputExcelPropertyList( _
@@ -435,7 +433,7 @@ Partial Public Class frmMain
             SetExcelRowValue(sheets, 1, i + 1, 1, sFieldArray)
         Next i
 
-        Dim RuledLine As typExcelRuledLine = SetExcelRuledLine(1, 1, 1, 1, 1, 1, 2, 2, 2, 2, 2, 2)
+        Dim RuledLine As typExcelRuledLine = SetExcelRuledLine(xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlThin, xlThin, xlThin, xlThin, xlThin, xlThin)
         DrawExcelRuledLineRange(sheets, 1, RuledLine, 1, 1, dt.Rows.Count + 1, dt.Columns.Count, &HFFFFFF)
         ' The whole table is ruled first; then the header row alone is drawn again with a gray
         ' color.
@@ -450,9 +448,9 @@ Partial Public Class frmMain
         Dim state As typExcelState = Nothing
         state.sheets = sheets
         state.ID = sID
-        Dim frmProgress As frmProgressDialog = New frmProgressDialog("期分け情報出力", AddressOf DoWorkOutputExcelTermList, state)
-        Dim Rslt As DialogResult = frmProgress.ShowDialog(Me)
-        frmProgress.Dispose()
+        Dim frmDialog As frmProgressDialog = New frmProgressDialog("期分け情報出力", AddressOf DoWorkOutputExcelTermList, state)
+        frmDialog.ShowDialog(Me)
+        frmDialog.Dispose()
     End Sub
 
     Private Sub DoWorkOutputExcelTermList( _
@@ -543,7 +541,7 @@ Partial Public Class frmMain
             iIDRowOffset = iIDRowArray(i) + 1
         Next i
 
-        Dim RuledLine As typExcelRuledLine = SetExcelRuledLine(1, 1, 1, 1, 1, 1, 2, 2, 2, 2, 2, 2)
+        Dim RuledLine As typExcelRuledLine = SetExcelRuledLine(xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlContinuous, xlThin, xlThin, xlThin, xlThin, xlThin, xlThin)
         DrawExcelRuledLineRange(sheets, 2, RuledLine, 2, 1, dt.Rows.Count + 1, dt.Columns.Count, &HFFFFFF)
         DrawExcelRuledLineRange(sheets, 2, RuledLine, 1, 1, 1, dt.Columns.Count, ColorTranslator.ToWin32(Color.LightGray))
 

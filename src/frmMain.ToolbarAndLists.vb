@@ -14,7 +14,6 @@ Partial Public Class frmMain
     ' ラベル移動の終了
     Private Sub RedrawMoveLabel()
         Dim ptP As System.Drawing.Point, ltLng As LatLng
-        Dim rctLbl As typRect
 
         ' GetPointToLatLng takes Y as counted up from the bottom edge, so the label's top-down Y
         ' is flipped first. With a height of 600 and rct.Y = 100 this gives 500, which is 200 px
@@ -51,8 +50,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        ' Only property rows carry the LabelLatitude/LabelLongitude columns. mrctMov.num is used
-        ' as the row index into mdtProperty.
+        ' Only property rows carry the LabelLatitude/LabelLongitude columns.
         If mrctMov.table = "マンションデータ" Then
             'マンションデータの場合はデータセットの更新
             With mdtProperty.Select("[ID] = '" & sID & "'")(0)
@@ -165,22 +163,22 @@ Partial Public Class frmMain
                                       ByRef ll As LatLng) As Point
         '緯度をピクセルに
         Try
-            Dim dCX As Integer, dCY As Integer, dX As Integer, dY As Integer
+            Dim nCX As Integer, nCY As Integer, nX As Integer, nY As Integer
 
-            dCX = prjGetLngToX(mCenterLL.Lng, mnZoom)
-            dCY = prjGetLatToY(mCenterLL.Lat, mnZoom, False)
+            nCX = prjGetLngToX(mCenterLL.Lng, mnZoom)
+            nCY = prjGetLatToY(mCenterLL.Lat, mnZoom, False)
 
-            ' dX is positive when the point lies west of the centre. Storing it in an Integer
+            ' nX is positive when the point lies west of the centre. Storing it in an Integer
             ' rounds it to a whole pixel. For example, a centre at 139.70, a point at 139.71 and
-            ' 0.0001 degrees per pixel give dX = -100, so X = Width/2 + 100.
-            dX = (mCenterLL.Lng - ll.Lng) / prjGetLngPerPixel(mnZoom)
+            ' 0.0001 degrees per pixel give nX = -100, so X = Width/2 + 100.
+            nX = (mCenterLL.Lng - ll.Lng) / prjGetLngPerPixel(mnZoom)
             ' The latitude scale is taken at the centre row, so the result is a linear
             ' approximation around the map centre.
-            dY = (ll.Lat - mCenterLL.Lat) / prjGetLatPerPixel(dCY, mnZoom)
+            nY = (ll.Lat - mCenterLL.Lat) / prjGetLatPerPixel(nCY, mnZoom)
 
-            GetLatLngToPoint.X = pic.Width / 2 - dX
+            GetLatLngToPoint.X = pic.Width / 2 - nX
             ' Screen Y grows downward, so points north of the centre get a smaller Y.
-            GetLatLngToPoint.Y = pic.Height / 2 - dY
+            GetLatLngToPoint.Y = pic.Height / 2 - nY
 
         Catch ex As Exception
 
@@ -511,7 +509,7 @@ Partial Public Class frmMain
             .ext = mclsMapStyle(nIndex).Extension
             .des = mclsMapStyle(nIndex).Description
             .rev = mclsMapStyle(nIndex).Reverse
-            .Mon = mclsMapStyle(nIndex).Monotone
+            .mon = mclsMapStyle(nIndex).Monotone
         End With
         ' GetDigitalMapUrl reads gblnReverse, so it must follow the style.
         gblnReverse = gtypMapStyle.rev
@@ -758,7 +756,7 @@ Partial Public Class frmMain
 
     ' 一覧リストクリック 選択行の移動
     Private Sub DataGridViewClick(ByVal dgv As DataGridView)
-        Dim sid As String = "", sLat As String = "", sLng As String = "", stbl As String = ""
+        Dim sfldID As String = "", sfldLat As String = "", sfldLng As String = "", stbl As String = ""
         Dim sKey As String
         Dim dLat As Double, dLng As Double, lt As LatLng, p As Point, ptMovCntr As Point
         Dim rctMapIn As Rectangle
@@ -769,18 +767,18 @@ Partial Public Class frmMain
 
             Select Case .Name
                 Case "dgvProperty"
-                    sid = "ID"
-                    sLat = "緯度"
-                    sLng = "経度"
+                    sfldID = "ID"
+                    sfldLat = "緯度"
+                    sfldLng = "経度"
                     stbl = "マンションデータ"
                 Case "dgvUserTable"
-                    GetUserTableSelectField(toolUserTable.Text, sid, sLat, sLng)
+                    GetUserTableSelectField(toolUserTable.Text, sfldID, sfldLat, sfldLng)
                     stbl = toolUserTable.Text
             End Select
 
-            sKey = .CurrentRow.Cells(sid).Value
-            dLat = .CurrentRow.Cells(sLat).Value
-            dLng = .CurrentRow.Cells(sLng).Value
+            sKey = .CurrentRow.Cells(sfldID).Value
+            dLat = .CurrentRow.Cells(sfldLat).Value
+            dLng = .CurrentRow.Cells(sfldLng).Value
 
             ' A latitude or longitude of exactly 0 is treated as not set.
             If dLat = 0 Or dLng = 0 Then MessageBox.Show("緯度経度が指定されていません") : Exit Sub
@@ -802,8 +800,8 @@ Partial Public Class frmMain
 
             ' 範囲外なら選択地点を中心に地図を移動
             If rctMapIn.Contains(p) = False Then
-                mCenterLL.Lat = .CurrentRow.Cells(sLat).Value
-                mCenterLL.Lng = .CurrentRow.Cells(sLng).Value
+                mCenterLL.Lat = .CurrentRow.Cells(sfldLat).Value
+                mCenterLL.Lng = .CurrentRow.Cells(sfldLng).Value
 
                 DrawMap(False)
                 WaitAsyncCancel()       '地図の読込後にプロットが描き直されるため、読込を待ってから選択色にする
@@ -823,7 +821,7 @@ Partial Public Class frmMain
                     mstrSelectUserID = sKey
             End Select
 
-            SyncSortedDataGrid(dgv, sKey, sid)
+            SyncSortedDataGrid(dgv, sKey, sfldID)
         End With
     End Sub
 

@@ -146,7 +146,7 @@ Partial Public Class frmMain
 
 ' Reached after a normal import, or again after a successful alternative import. Either way the
 ' conversion and system registration run the same.
-Export_Process:
+Register_Process:
         ' 変換
         If bConvert = True Then
             If Not ConvertGeodetic(cnImport, trImport, sTable, sLatField, sLngField) Then
@@ -215,7 +215,7 @@ Import_Error:
             ' trImport is passed ByRef and comes back as a new open transaction. The commit above
             ' then applies to the re-imported rows.
             If ReImportUserData(cnImport, trImport, sFile, sSource, sTable) Then
-                GoTo Export_Process
+                GoTo Register_Process
             End If
         End If
         mdlOledb.CloseConnection(cnImport)
@@ -367,7 +367,6 @@ Import_Error:
     ''' </summary>
     Private Function GetImportFileName() As String
 
-        Dim objFileOpen As New SaveFileDialog
         Dim dlgExcel As New OpenFileDialog
         Dim sPath As String
 
@@ -395,12 +394,12 @@ Import_Error:
     End Function
     Private Function GetImportFileDialogFilter() As String
         Dim strOutput As String
-        Dim lMaxVersion As Integer
+        Dim nIndex As Integer
 
         strOutput = ""
 
         ' Excel関連
-        Call GetExcelFileDialogFilter(strOutput, lMaxVersion, "")
+        Call GetExcelFileDialogFilter(strOutput, nIndex, "")
 
         ' Text関連
         If strOutput <> "" Then strOutput = strOutput & "|"
@@ -443,7 +442,6 @@ Import_Error:
 
     End Sub
     Private Sub toolFilterUserData_Click(sender As Object, e As EventArgs) Handles toolFilterUserData.Click
-        Dim objForm As New frmFilterUserData
         If toolUserTable.Text = "" Then
             MessageBox.Show("ユーザーデータを選択してください")
         Else
@@ -459,8 +457,8 @@ Import_Error:
     Public Sub RunFilterUserData()
         Dim clrLabel As Color
         Dim strFilterString As String
-        Dim strTable As String
-        strTable = ""
+        Dim strIDField As String
+        strIDField = ""
 
         strFilterString = gFormFilterUserData.FilterString
 
@@ -479,9 +477,9 @@ Import_Error:
         ' The count is taken from the filtered view, so it shows only the matching rows.
         lblUserData.Text = toolUserTable.Text & "(" & mdtUser.DefaultView.Count & " 件)"
         SetModeUserDataLabelColor(clrLabel)
-        GetUserTableSelectField(toolUserTable.Text, strTable, "", "")
+        GetUserTableSelectField(toolUserTable.Text, strIDField, "", "")
         ' The grid and the map are refreshed after the filter changes, so both show the same rows.
-        Call SyncSortedDataGrid(dgvUserTable, mstrSelectUserID, strTable)
+        Call SyncSortedDataGrid(dgvUserTable, mstrSelectUserID, strIDField)
         Call PlotData(picData)
     End Sub
 
