@@ -245,12 +245,12 @@ Public Class frmAddress
         Dim strRail As String = "http://express.heartrails.com/api/json?method=getLines&area=" & Uri.EscapeUriString(mstrArea)
 
         Dim Response As Dictionary(Of String, Object) = mdlLibrary.GetJSONResponse(strRail)
-        Dim prefectures As ArrayList = CType(Response("line"), ArrayList)
+        Dim RailList As ArrayList = CType(Response("line"), ArrayList)
 
-        Dim itmItem(prefectures.Count - 1) As clsItem
+        Dim itmItem(RailList.Count - 1) As clsItem
         For Count As Integer = 0 To itmItem.Length - 1
             itmItem(Count) = New clsItem
-            itmItem(Count).SetValue(prefectures(Count), prefectures(Count))
+            itmItem(Count).SetValue(RailList(Count), RailList(Count))
         Next Count
 
         mdlComboListbox.SetComboItem(cmbRail, itmItem)  'コンボ・ボックスへのセット

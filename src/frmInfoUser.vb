@@ -48,8 +48,7 @@ Public Class frmInfoUser
 
             For i = 0 To objDT.Columns.Count - 1
                 ' Only the first returned row is shown, with one grid row per source column.
-                Dim viewData As String() = New String() {objDT.Columns(i).ColumnName, objDT.Rows(0).Item(i).ToString}
-                .Rows.Add(viewData)
+                .Rows.Add(New String() {objDT.Columns(i).ColumnName, objDT.Rows(0).Item(i).ToString})
             Next i
         End With
 

@@ -114,15 +114,15 @@ Public Class frmSearchProperty
                 ' Every TextBox whose name ends in "Bgn" or "End" is treated as a numeric range
                 ' field. It is paired by its shared prefix, and GetBetweenWhereString uses the
                 ' same prefixes. Renaming one side breaks both the check and the query.
-                Dim Extension As String = ctrl.Name.Substring(Len(ctrl.Name) - 3, 3)
-                If Extension = "Bgn" Or Extension = "End" Then
+                Dim Suffix As String = ctrl.Name.Substring(Len(ctrl.Name) - 3, 3)
+                If Suffix = "Bgn" Or Suffix = "End" Then
                     If ctrl.Text <> "" Then
                         If IsNumeric(ctrl.Text) = False Then
                             bln = False
                             sErr = "数値で入力してください"
                             Exit For
                         Else
-                            Dim subName As String = ctrl.Name.Substring(0, Len(ctrl.Name) - Len(Extension))
+                            Dim subName As String = ctrl.Name.Substring(0, Len(ctrl.Name) - Len(Suffix))
                             Dim ctrlNameBgn As String = subName & "Bgn"
                             Dim ctrlNameEnd As String = subName & "End"
                             ' A reversed range is swapped only when both ends are filled. The
@@ -260,7 +260,6 @@ Public Class frmSearchProperty
 
     Private Sub AddAddressList()
         If cmbPref.Text = "" Then Exit Sub
-        Dim s As String = cmbPref.Text
 
         Dim m As String()
         If lstCity.SelectedItems.Count > 0 Then

@@ -20,7 +20,7 @@ Public Class frmTerm
         Me.Close()
     End Sub
 
-    Private Sub frmInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTerm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.CancelButton = cmdClose
         SetPropertyData()
     End Sub
