@@ -44,7 +44,7 @@ Public Class frmFilterUserData
         Dim sRtn As String
         Dim sTmp As String
         Dim sWrk() As String
-        Dim sChar As String = " = "
+        Dim sOperator As String = " = "
 
         sTmp = ""
 
@@ -67,13 +67,13 @@ Public Class frmFilterUserData
                         ' String fields get a contains match with the item wrapped as *item*.
                         ' Other text-typed fields use " = ".
                         If OledbGetFieldType(cn, msTable, mtypList(i).Field) = "System.String" Then
-                            sChar = " LIKE "
+                            sOperator = " LIKE "
                             sTmp = "*"
                         Else
-                            sChar = " = "
+                            sOperator = " = "
                             sTmp = ""
                         End If
-                        sWrk(mtypList(i).Group) = sWrk(mtypList(i).Group) & mtypList(i).Field & sChar & OledbQuotedString(sTmp & mtypList(i).Item & sTmp, cn, msTable, mtypList(i).Field)
+                        sWrk(mtypList(i).Group) = sWrk(mtypList(i).Group) & mtypList(i).Field & sOperator & OledbQuotedString(sTmp & mtypList(i).Item & sTmp, cn, msTable, mtypList(i).Field)
                     Case 1      '数値
                         If mtypList(i).sStart <> "" And mtypList(i).sEnd <> "" Then
                             ' Ranges include the start and exclude the end. Entering 10 and 20 for
@@ -151,15 +151,15 @@ Public Class frmFilterUserData
         Me.SuspendLayout()
         mnPanel = mnPanel + 1
         Dim pnl As Panel = New Panel
-        Dim sFwd As String
+        Dim sPrev As String
         pnl.Name = "pnlFilter" & mnPanel
         pnl.BorderStyle = BorderStyle.FixedSingle
         ' Subtraction binds tighter than `&`, so this names the previous panel, for example
         ' "pnlFilter1" when mnPanel is 2.
-        sFwd = "pnlFilter" & mnPanel - 1
-        pnl.Size = New Size(Controls(sFwd).Width, Controls(sFwd).Height)
+        sPrev = "pnlFilter" & mnPanel - 1
+        pnl.Size = New Size(Controls(sPrev).Width, Controls(sPrev).Height)
         ' The new panel has the same size as the previous one and is placed 10 pixels below it.
-        pnl.Location = New Point(Controls(sFwd).Left, Controls(sFwd).Top + Controls(sFwd).Height + 10)
+        pnl.Location = New Point(Controls(sPrev).Left, Controls(sPrev).Top + Controls(sPrev).Height + 10)
         Me.Controls.Add(pnl)
         SetLayoutButtonControl(pnl)
 
@@ -269,10 +269,8 @@ Public Class frmFilterUserData
 
         Dim nBgn As Double
         Dim nEnd As Double
-        Dim nn As Integer
 
-        Dim sOldFld As String
-        Dim bln As Boolean
+        Dim sFldType As String
         ' A button named "cmdAdd3" belongs to panel 3.
         Dim i As Integer = CInt(Replace(btn.Name, "cmdAdd", ""))
         Dim pnl As Panel = DirectCast(Me.Controls("pnlFilter" & i), Panel)
@@ -284,10 +282,10 @@ Public Class frmFilterUserData
             Exit Sub
         End If
 
-        sOldFld = OledbGetFieldType(cn, msTable, cmb.Text)
+        sFldType = OledbGetFieldType(cn, msTable, cmb.Text)
         Dim iType As Integer
 
-        Select Case sOldFld
+        Select Case sFldType
             Case "System.Char", "System.String"
                 iType = 0      'テキスト
             Case "System.Int16", "System.Int32", "System.Int64", "System.UInt16", "System.UInt32", "System.UInt64", "System.Single", "System.Double", "System.Decimal"
@@ -370,14 +368,13 @@ Public Class frmFilterUserData
             Exit Sub
         End If
 
-        nn = i
         sFld = cmb.Text
         Dim nArrayNum As Integer = mtypList.Length
         ReDim Preserve mtypList(nArrayNum)
         With mtypList(nArrayNum)
-            .Group = nn
+            .Group = i
             .Type = iType
-            .FieldType = sOldFld
+            .FieldType = sFldType
             ' Index is the row this condition takes in its group's list box. DecrementFilterIndex
             ' keeps it equal to the list position after a deletion, and deletion finds the array
             ' slot by this value.
@@ -452,16 +449,12 @@ Public Class frmFilterUserData
     End Sub
 
     Private Sub DeleteFilterList(ByVal btn As Button)
-        Dim sFld As String
-        Dim sItm As String
         Dim pnl As Panel
         Dim lst As ListBox
-        Dim cmb As ComboBox
 
         Dim i As Integer = CInt(Replace(btn.Name, "cmdDel", ""))
         pnl = Me.Controls("pnlFilter" & i)
         lst = pnl.Controls("lstFilter" & i)
-        cmb = pnl.Controls("cmbField" & i)
 
         If lst.SelectedIndex < 0 Then
             Exit Sub
@@ -522,13 +515,12 @@ Public Class frmFilterUserData
         Dim cmb As ComboBox = DirectCast(sender, ComboBox)
         Dim nNo As Integer = CInt(Replace(cmb.Name, "cmbField", ""))
         Dim pnl As Panel
-        Dim sFld As String
-        Dim sOldFld As String
+        Dim sFldType As String
         Dim bln As Boolean
 
-        sOldFld = OledbGetFieldType(cn, msTable, cmb.Text)
+        sFldType = OledbGetFieldType(cn, msTable, cmb.Text)
 
-        Select Case sOldFld
+        Select Case sFldType
             ' AddFilterList handles these types as text, so they take the item box too.
             Case "System.Char", "System.String", "System.Boolean", "System.Byte", "System.SByte"
                 bln = True
@@ -589,7 +581,7 @@ Public Class frmFilterUserData
         ' Index 0 raises ComboSelectedIndexChanged, which resets which inputs are visible. The
         ' combo must hold at least one field.
         DirectCast(pnl.Controls("cmbField" & mnPanel), ComboBox).SelectedIndex = 0
-        DirectCast(pnl.Controls("txtItem" & mnPanel), TextBox).Text = ""
+        pnl.Controls("txtItem" & mnPanel).Text = ""
         DirectCast(pnl.Controls("lstFilter" & mnPanel), ListBox).Items.Clear()
         SetLayoutButtonControl(pnl)
 

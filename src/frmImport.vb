@@ -211,30 +211,30 @@ Public Class frmImport
     ''' </summary>
     Private Function CheckImport() As Boolean
 
-        Dim mstrMessage As String = ""
+        Dim strMessage As String = ""
         Dim strWhere As String
         If Me._Table = "" Or _
             Me._LatField = "" Or _
             Me._LngField = "" Or _
             Me._IDField = "" Then
-            mstrMessage = mstrMessage + "指定されていない項目があります" + vbNewLine
+            strMessage = strMessage + "指定されていない項目があります" + vbNewLine
         Else
             'テーブル名の重複
             strWhere = "[TableName] = '" + Replace(Me.txtTable.Text, "'", "''") + "'"
             If OledbGetRecordCount(cn, "sysUserTable", "ID", strWhere, "") > 0 Then
-                mstrMessage = mstrMessage + "このテーブル名は既に使われています" + vbNewLine
+                strMessage = strMessage + "このテーブル名は既に使われています" + vbNewLine
             End If
             '項目が一意かをチェックする
             If CheckUniqueValue() = False Then
-                mstrMessage = mstrMessage + "IDフィールドの値が一意ではありません" + vbNewLine
+                strMessage = strMessage + "IDフィールドの値が一意ではありません" + vbNewLine
             End If
             '緯度経度値のチェック
             If CheckLatLngValue() = False Then
-                mstrMessage = mstrMessage + "緯度経度フィールドが条件を満たしていません"
+                strMessage = strMessage + "緯度経度フィールドが条件を満たしていません"
             End If
         End If
-        If mstrMessage <> "" Then
-            MessageBox.Show(mstrMessage)
+        If strMessage <> "" Then
+            MessageBox.Show(strMessage)
             Exit Function
         End If
 

@@ -200,14 +200,13 @@ Public Class frmLayer
     ''' ====================================================================
     Private Sub DataGridUpdate()
         Dim cb As OleDbCommandBuilder = New OleDbCommandBuilder(mda)
-        Dim cm As OleDbCommand
 
         ' Pushes a pending cell edit into mdt. Without this, the value still being edited would be
         ' left out of the Update.
         BindingContext(mdt).EndCurrentEdit()
         ' Generates the UPDATE from mda's SELECT. The command builder needs that result to include
         ' a key column.
-        cm = cb.GetUpdateCommand()
+        cb.GetUpdateCommand()
         mda.Update(mdt)
     End Sub
 
@@ -297,7 +296,7 @@ Public Class frmLayer
         Dim nID As Integer
         Dim strSqlCmd As String
         Dim strTable As String
-        Dim cmdTrans As OleDbTransaction
+        Dim trUser As OleDbTransaction
         Dim cnTrans As OleDbTransaction
         ' Any Exit Function in this routine returns False, which makes the caller show the failure
         ' message.
@@ -318,11 +317,11 @@ Public Class frmLayer
 
         ' The user-database transaction stays open until the other database's changes commit, so
         ' the DROP is committed last.
-        cmdTrans = cn.BeginTransaction
+        trUser = cn.BeginTransaction
         'ユーザパスから削除(トランザクション反映)
         strSqlCmd = "DROP TABLE [" & strTable & "]"
-        If OledbCommandExecute(cn, strSqlCmd, cmdTrans) = False Then
-            cmdTrans.Rollback()
+        If OledbCommandExecute(cn, strSqlCmd, trUser) = False Then
+            trUser.Rollback()
             CloseConnection(cn)
             Exit Function
         End If
@@ -363,7 +362,7 @@ Public Class frmLayer
 
         ' Commit order is main database first, then the DROP in the user database.
         cnTrans.Commit()
-        cmdTrans.Commit()
+        trUser.Commit()
         CloseConnection(cn)
 
         '配列から該当テーブルを削除
@@ -437,7 +436,7 @@ Public Class frmLayer
     ''' <remarks></remarks>
     ''' ====================================================================
     Private Sub cmdDetail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDetail.Click
-        Dim frmDefault As frmLayerDetail = New frmLayerDetail
+        Dim frmDetail As frmLayerDetail = New frmLayerDetail
         Dim nIndex As Integer
 
         If IsNothing(dgvLayer.CurrentRow) Then Exit Sub
@@ -445,17 +444,17 @@ Public Class frmLayer
         ' 順序の変更で行の並びが読込時と変わるため、配列の位置はIDで求める
         nIndex = GetUserDataIndex(dgvLayer.CurrentRow.Cells("ID").Value)
 
-        frmDefault.UserData = mtypUserData(nIndex)
+        frmDetail.UserData = mtypUserData(nIndex)
 
-        frmDefault.ShowDialog(Me)
+        frmDetail.ShowDialog(Me)
 
         ' On cancel the array entry is left untouched.
-        If frmDefault.UserCancel = True Then
-            frmDefault.Dispose()
+        If frmDetail.UserCancel = True Then
+            frmDetail.Dispose()
             Exit Sub
         End If
-        mtypUserData(nIndex) = frmDefault.UserData
-        frmDefault.Dispose()
+        mtypUserData(nIndex) = frmDetail.UserData
+        frmDetail.Dispose()
     End Sub
 
     ''' ====================================================================

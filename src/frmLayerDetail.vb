@@ -246,8 +246,8 @@ Public Class frmLayerDetail
 
         Dim fontFam() As System.Drawing.FontFamily = System.Drawing.FontFamily.Families
         Dim font As System.Drawing.FontFamily
-        Dim flugCounter As Integer
-        Dim typItems(0) As clsItem
+        Dim nCnt As Integer
+        Dim items(0) As clsItem
 
         cmbFontName.DropDownStyle = ComboBoxStyle.DropDownList
         ' Owner drawing lets cmbFontName_DrawItem show each name in its own face.
@@ -260,10 +260,10 @@ Public Class frmLayerDetail
             ' New Font(name, size) asks for the regular style, both here and in the preview, so
             ' families without it are left out.
             If font.IsStyleAvailable(FontStyle.Regular) Then
-                If flugCounter > typItems.Length - 1 Then ReDim Preserve typItems(flugCounter)
-                typItems(flugCounter) = New clsItem
-                typItems(flugCounter).SetValue(font.Name, font.Name)
-                flugCounter += 1
+                If nCnt > items.Length - 1 Then ReDim Preserve items(nCnt)
+                items(nCnt) = New clsItem
+                items(nCnt).SetValue(font.Name, font.Name)
+                nCnt += 1
             End If
         Next
 
@@ -271,7 +271,7 @@ Public Class frmLayerDetail
         cmbFontName.Items.Clear()
 
         '選択項目をセット
-        Call SetComboItem(cmbFontName, typItems)
+        Call SetComboItem(cmbFontName, items)
 
         'フォントから選択位置を求めコンボの位置を設定
         cmbFontName.SelectedIndex = GetComboSelectedIndex(cmbFontName, mtypUserData.FontName, EnumComboItem.Content, False)
@@ -333,20 +333,20 @@ Public Class frmLayerDetail
     ''' <remarks></remarks>
     Private Sub SetLayerNumericCombo(ByVal cmb As ComboBox, ByVal nStart As Integer, ByVal nEnd As Integer, ByVal nStep As Integer, ByVal nVal As Integer)
 
-        Dim typComboItems(0) As clsItem
-        Dim flugCounter As Integer
+        Dim items(0) As clsItem
+        Dim nCnt As Integer
 
         With cmb
             ' For example, 6 to 40 step 2 gives 18 items: 6, 8 … 40.
             For ii As Integer = nStart To nEnd Step nStep
-                If flugCounter > typComboItems.Length - 1 Then ReDim Preserve typComboItems(flugCounter)
-                typComboItems(flugCounter) = New clsItem
-                typComboItems(flugCounter).SetValue(ii, ii)
-                flugCounter += 1
+                If nCnt > items.Length - 1 Then ReDim Preserve items(nCnt)
+                items(nCnt) = New clsItem
+                items(nCnt).SetValue(ii, ii)
+                nCnt += 1
             Next
 
             .Items.Clear()
-            SetComboItem(cmb, typComboItems)
+            SetComboItem(cmb, items)
 
             .SelectedIndex = GetComboSelectedIndex(cmb, nVal, EnumComboItem.Content, False)
             ' The size combos are editable, so a stored value missing from the list is still shown
@@ -407,7 +407,7 @@ Public Class frmLayerDetail
     ''' <param name="lbl"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Overloads Function GetSelectColor(ByVal lbl As Label) As Integer
+    Private Function GetSelectColor(ByVal lbl As Label) As Integer
 
         'カラーダイアログ表示
         Using dlg As New ColorDialog
@@ -489,8 +489,8 @@ Public Class frmLayerDetail
     ''' <remarks></remarks>
     Private Sub DrawLegend()
 
-        Dim fontSize As New System.Drawing.SizeF
-        Dim strFormat As New System.Drawing.StringFormat
+        Dim sizLabel As New System.Drawing.SizeF
+        Dim sfmt As New System.Drawing.StringFormat
         Dim strLabel As String
 
         If mstrLabel Is Nothing Then Exit Sub
@@ -525,10 +525,10 @@ Public Class frmLayerDetail
         ' Each label field is drawn on its own line.
         strLabel = String.Join(vbCrLf, mstrLabel)
 
-        Dim Georgianfont As New System.Drawing.Font(mtypUserData.FontName, mtypUserData.FontSize)
+        Dim fnt As New System.Drawing.Font(mtypUserData.FontName, mtypUserData.FontSize)
 
         'ラベル領域の幅を求める
-        fontSize = g.MeasureString(strLabel, Georgianfont, 1000, strFormat)
+        sizLabel = g.MeasureString(strLabel, fnt, 1000, sfmt)
 
         ' The label box starts at the marker's bottom-right corner, for example (35,35) for size
         ' 30.
@@ -537,27 +537,27 @@ Public Class frmLayerDetail
 
         Dim rcLabel As New System.Drawing.Rectangle( _
         ptLabel.X, ptLabel.Y, _
-        fontSize.Width, fontSize.Height)
+        sizLabel.Width, sizLabel.Height)
 
-        Dim SolidBrush As System.Drawing.SolidBrush
+        Dim brs As System.Drawing.SolidBrush
 
-        SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(mtypUserData.PlotColor))
-        g.FillEllipse(SolidBrush, rcPlot)
-        SolidBrush.Dispose()
+        brs = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(mtypUserData.PlotColor))
+        g.FillEllipse(brs, rcPlot)
+        brs.Dispose()
 
         'ラベルの背景色
-        SolidBrush = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.LabelColor))
+        brs = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.LabelColor))
 
-        g.FillRectangle(SolidBrush, rcLabel)
+        g.FillRectangle(brs, rcLabel)
         g.DrawRectangle(Pens.Black, rcLabel)
-        SolidBrush.Dispose()
+        brs.Dispose()
 
-        SolidBrush = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.FontColor))
-        g.DrawString(strLabel, Georgianfont, SolidBrush, rcLabel.Left, rcLabel.Top)
+        brs = New System.Drawing.SolidBrush(Color.FromArgb(mtypUserData.FontColor))
+        g.DrawString(strLabel, fnt, brs, rcLabel.Left, rcLabel.Top)
 
-        SolidBrush.Dispose()
-        Georgianfont.Dispose()
-        strFormat.Dispose()
+        brs.Dispose()
+        fnt.Dispose()
+        sfmt.Dispose()
         g.Dispose()
 
     End Sub
