@@ -51,43 +51,43 @@ Module mdlLibraryExcel
     Public Function CanExcelCreate() As Boolean
         ' The function defaults to False, so it returns False when CreateObject fails.
         On Error GoTo L0
-        Dim ex As Object
-        ex = CreateObject("Excel.Application", "")
-        ex.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(ex)
+        Dim exl As Object
+        exl = CreateObject("Excel.Application", "")
+        exl.Quit()
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(exl)
         CanExcelCreate = True
         On Error GoTo 0
 L0:
     End Function
 
     Public Function GetExcelFileName(ByVal sName As String) As String
-        Dim execl_FileInfo As SaveFileDialog = New SaveFileDialog()
+        Dim dlgExcel As SaveFileDialog = New SaveFileDialog()
         Dim nIndex As Integer
         Dim sFilter As String = ""
         Dim sFile As String = ""
-        Dim sExtention As String
+        Dim sExtension As String
 
-        sExtention = mdlLibraryExcel.GetExcelExtention()
+        sExtension = mdlLibraryExcel.GetExcelExtension()
 
-        mdlLibraryExcel.GetExcelFileDialogFilter(sFilter, nIndex, sExtention)
+        mdlLibraryExcel.GetExcelFileDialogFilter(sFilter, nIndex, sExtension)
 
         ' The default name is sName, an underscore, then today's date as yyyyMMdd.
-        execl_FileInfo.FileName = sName & "_" & Format(Now, "yyyyMMdd")   'デフォルトのファイル名
-        execl_FileInfo.AddExtension = True  '拡張子を自動で付加する
-        execl_FileInfo.Title = sName & "の出力"   'ダイアログのタイトル
-        execl_FileInfo.Filter = sFilter   'フィルタ
-        execl_FileInfo.FilterIndex = nIndex   '初期選択インデックス
-        execl_FileInfo.RestoreDirectory = True  '前回のフォルダへ戻る
+        dlgExcel.FileName = sName & "_" & Format(Now, "yyyyMMdd")   'デフォルトのファイル名
+        dlgExcel.AddExtension = True  '拡張子を自動で付加する
+        dlgExcel.Title = sName & "の出力"   'ダイアログのタイトル
+        dlgExcel.Filter = sFilter   'フィルタ
+        dlgExcel.FilterIndex = nIndex   '初期選択インデックス
+        dlgExcel.RestoreDirectory = True  '前回のフォルダへ戻る
 
-        If execl_FileInfo.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            sFile = execl_FileInfo.FileName
+        If dlgExcel.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            sFile = dlgExcel.FileName
         End If
 
         ' Empty when the dialog is cancelled.
         GetExcelFileName = sFile
     End Function
 
-    Public Function GetExcelExtention() As String
+    Public Function GetExcelExtension() As String
         Dim sVer As String
         Dim sExtension As String = ""
 
@@ -104,18 +104,18 @@ L0:
             End If
         End If
 
-        GetExcelExtention = sExtension
+        GetExcelExtension = sExtension
 
     End Function
 
     Public Function GetExcelVersion() As String
         On Error GoTo L0
-        Dim book As Object
+        Dim exl As Object
         Dim sVer As String
-        book = CreateObject("Excel.Application", "")
-        sVer = book.Version
-        book.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(book)
+        exl = CreateObject("Excel.Application", "")
+        sVer = exl.Version
+        exl.Quit()
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(exl)
         On Error GoTo 0
 L0:
         ' sVer is empty when Excel cannot be created. Otherwise it holds Excel's version string,
@@ -129,7 +129,7 @@ L0:
         sVer = GetExcelVersion()
         If sVer <> "" Then
             nIndex = 1
-            ' Same rule as GetExcelExtention, so the filter always offers the extension that
+            ' Same rule as GetExcelExtension, so the filter always offers the extension that
             ' function returns.
             If CInt(sVer) > 11 And _
                ExistExcelAceDriver() Then
@@ -566,7 +566,6 @@ L0:
     Public Function GetImportConnectionString(ByVal sPath As String, ByVal sSource As String, ByVal sTable As String, Optional ByVal sWhr As String = "") As String
         Dim sExtend As String = ""
         Dim sExt As String
-        Dim sProv As String = ""
 
         sExt = Path.GetExtension(sPath).ToUpper
 
@@ -602,7 +601,6 @@ L0:
     Public Function GetSelectConnectionString(ByVal sPath As String, ByVal sSource As String, ByVal sTable As String, Optional ByVal sFld As String = "*", Optional ByVal sWhr As String = "") As String
         Dim sExtend As String = ""
         Dim sExt As String
-        Dim sProv As String = ""
 
         sExt = Path.GetExtension(sPath).ToUpper
 

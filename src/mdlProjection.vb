@@ -86,7 +86,7 @@ Public Module mdlProjection
 
 		' This is the inverse of GetLatToY for a tile row. Y = 2^(Zoom-1) gives n = 1, so latitude
 		' 0.
-		n = Math.Pow(2.718281828459045, (0.5 - (Y / Math.Pow(2, Zoom))) * 4 * Math.PI)
+		n = Math.Pow(Math.E, (0.5 - (Y / Math.Pow(2, Zoom))) * 4 * Math.PI)
 		
 		Return Math.Asin((n - 1) / (n + 1)) * 180 / Math.PI
 	End Function
@@ -102,8 +102,8 @@ Public Module mdlProjection
 		Dim n1 As Double
 		Dim n2 As Double
 
-		n1 = Math.Pow(2.718281828459045, (0.5 - (Y / Math.Pow(2, Zoom))) * 4 * Math.PI)
-		n2 = Math.Pow(2.718281828459045, (0.5 - ((Y + 1) / Math.Pow(2, Zoom))) * 4 * Math.PI)
+		n1 = Math.Pow(Math.E, (0.5 - (Y / Math.Pow(2, Zoom))) * 4 * Math.PI)
+		n2 = Math.Pow(Math.E, (0.5 - ((Y + 1) / Math.Pow(2, Zoom))) * 4 * Math.PI)
 	
 		' This is the latitude span of row Y spread evenly over 256 pixels, so it is an average
 		' for that tile.
